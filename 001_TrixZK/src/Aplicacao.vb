@@ -3,8 +3,8 @@ Imports System.IO
 Imports System.Text
 Imports System.Windows.Forms
 
-Imports Galnelia.ControlsNet
-Imports Galnelia.DBA
+Imports Secullum.ControlsNet
+Imports Secullum.DBA
 
 Public Class Aplicacao
 

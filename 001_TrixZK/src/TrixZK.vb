@@ -1,6 +1,6 @@
-Imports Galnelia.ControlsNet
+Imports Secullum.ControlsNet
 Imports Microsoft.VisualBasic.CompilerServices
-Imports Galnelia.Traducao
+Imports Secullum.Traducao
 
 Public Class TrixZK
 

@@ -90,6 +90,8 @@ Public Class frmRECEBER
         End
     End Sub
 
+    Private Delegate Sub AtualizacaoGenerica()
+
     Private Sub AtualizarStatusComunicacao(ByVal status As String) Handles _equipamentoTrixZk.AtualizarStatusComunicacao
         ' The event is raised on the worker thread, so the label is set through the UI thread.
         Me.Invoke(New AtualizacaoGenerica(Sub()

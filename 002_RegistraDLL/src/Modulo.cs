@@ -19,7 +19,7 @@ namespace RegistraDLL
 
             // On 64-bit Windows, SysWOW64 holds the 32-bit system DLLs, so it is preferred
             // whenever it exists; otherwise system32 is used.
-            var target = (Directory.Exists(str + (Directory.Exists(str + @"SysWOW64\") ? @"SysWOW64\" : @"system32\")) ? str + @"SysWOW64\" : (str + @"system32\"));
+            var target = str + (Directory.Exists(str + @"SysWOW64\") ? @"SysWOW64\" : @"system32\");
             var target2 = Application.StartupPath + @"\";
 
             if (File.Exists(target + @"zkemkeeper.dll"))

@@ -1,4 +1,4 @@
-Imports Galnelia.ComponentesNet
+Imports Secullum.ControlsNet
 Imports System.Text
 Imports System.IO
 Imports System.ComponentModel
@@ -617,7 +617,7 @@ Public Class Comunicacao
                     Dim dedo As String = codigoArr(2).ToString
 
                     Dim pessoa As New Pessoa
-                    pessoa.Codigo = dadosDigital(0)("n_identificador").ToString
+                    pessoa.Codigo = dadosDigital.Rows(0)("n_identificador").ToString
                     ' List.Contains uses Pessoa's IEquatable comparison, so each ID is added only
                     ' once however many fingers it has.
                     If Not listaPessoas.Contains(pessoa) Then listaPessoas.Add(pessoa)

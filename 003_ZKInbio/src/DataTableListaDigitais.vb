@@ -1,4 +1,4 @@
-Imports Galnelia.DBA
+Imports Secullum.DBA
 
 ''' <summary>
 ''' Holds stored templates joined with employee data. Columns are read by name, so renaming one

@@ -225,7 +225,7 @@ Imports Secullum.DBA
         ' Only rows of type Digital_PRIOX are looked up here, and only the first id's images
         ' are removed. The delete below filters by template code alone, whatever the biometry
         ' type.
-        Dim tabela As DataTable = m_bancoDeDados.RetornaTabela("select id from funcionarios_digitais where template_codigo = '" & templateCodigo.Replace("'", "''") & "' and tipo_biometria = " & TiposBiometrias.Digital_PRIOX)
+        Dim tabela As DataTable = m_bancoDeDados.RetornaTabela("select id from funcionarios_digitais where template_codigo = '" & templateCodigo.Replace("'", "''") & "' and tipo_biometria = " & TiposBiometrias.ZK)
         If tabela.Rows.Count = 0 Then
             Return ResultadoExclusaoDigital.RegistroNaoEncontrado
         End If
@@ -281,7 +281,7 @@ Imports Secullum.DBA
         ClausulaCmd.Append(Dedo)
         ClausulaCmd.Append(" AND tipo_biometria")
         ClausulaCmd.Append(" = ")
-        ClausulaCmd.Append(CType(TiposBiometrias.Digital_PRIOX, Short))
+        ClausulaCmd.Append(CType(TiposBiometrias.ZK, Short))
 
         Using DataTable As DataTable = m_bancoDeDados.RetornaTabela(ClausulaCmd.ToString)
 
@@ -426,7 +426,7 @@ Imports Secullum.DBA
     ''' -1 type also count as fingerprints.
     ''' </summary>
     Public Function ProximoDedoDisponivel(ByVal IDPessoa As Integer) As Integer
-        Using ds As DataTable = m_bancoDeDados.RetornaTabela("SELECT count(id) FROM funcionarios_digitais WHERE (tipo_biometria is null or tipo_biometria = -1 or tipo_biometria = " & CType(TiposBiometrias.Digital_PRIOX, Short).ToString() & ") and pessoa_id = " & CType(IDPessoa, String))
+        Using ds As DataTable = m_bancoDeDados.RetornaTabela("SELECT count(id) FROM funcionarios_digitais WHERE (tipo_biometria is null or tipo_biometria = -1 or tipo_biometria = " & CType(TiposBiometrias.ZK, Short).ToString() & ") and pessoa_id = " & CType(IDPessoa, String))
             If ds.Rows.Count <> 0 Then
                 Return CInt(ds.Rows(0).Item(0))
             Else

@@ -29,35 +29,35 @@ Partial Class frmCONFIGURACOES
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCONFIGURACOES))
         Me.Label11 = New System.Windows.Forms.Label()
         Me.PictureBox2 = New System.Windows.Forms.PictureBox()
-        Me.btnCancelar = New Galnelia.ControlsNet.secBOTAO()
-        Me.btnCONCLUIR = New Galnelia.ControlsNet.secBOTAO()
+        Me.btnCancelar = New Secullum.ControlsNet.secBOTAO()
+        Me.btnCONCLUIR = New Secullum.ControlsNet.secBOTAO()
         Me.TabPage2 = New System.Windows.Forms.TabPage()
         Me.lnkLISTAR_STATUS = New System.Windows.Forms.LinkLabel()
         Me.dgvGRADE = New System.Windows.Forms.DataGridView()
-        Me.pnlCOMU = New Galnelia.ControlsNet.secPANEL()
+        Me.pnlCOMU = New Secullum.ControlsNet.secPANEL()
         Me.Label25 = New System.Windows.Forms.Label()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.tabGERAL = New System.Windows.Forms.TabPage()
-        Me.txtENDERECO_IP = New Galnelia.ControlsNet.secTEXT()
+        Me.txtENDERECO_IP = New Secullum.ControlsNet.secTEXT()
         Me.lblENDERECO_IP = New System.Windows.Forms.Label()
-        Me.txtMODELO = New Galnelia.ControlsNet.secTEXT()
+        Me.txtMODELO = New Secullum.ControlsNet.secTEXT()
         Me.lstPORTAS = New System.Windows.Forms.ListBox()
-        Me.pnlPORTA = New Galnelia.ControlsNet.secPANEL()
+        Me.pnlPORTA = New Secullum.ControlsNet.secPANEL()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Acionamento = New System.Windows.Forms.Label()
         Me.nudACIONAMENTO = New System.Windows.Forms.NumericUpDown()
-        Me.cboVERIFICACAO = New Galnelia.ControlsNet.secCOMBOBOX()
+        Me.cboVERIFICACAO = New Secullum.ControlsNet.secCOMBOBOX()
         Me.Label3 = New System.Windows.Forms.Label()
-        Me.cboESTADO = New Galnelia.ControlsNet.secCOMBOBOX()
+        Me.cboESTADO = New Secullum.ControlsNet.secCOMBOBOX()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.txtPORTA = New Galnelia.ControlsNet.secTEXT()
-        Me.txtCHAVE = New Galnelia.ControlsNet.secTEXT()
+        Me.txtPORTA = New Secullum.ControlsNet.secTEXT()
+        Me.txtCHAVE = New Secullum.ControlsNet.secTEXT()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label13 = New System.Windows.Forms.Label()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.tcCONFIGS = New System.Windows.Forms.TabControl()
-        Me.btnENVIAR = New Galnelia.ControlsNet.secFLATBOTAO()
-        Me.btnRECEBER = New Galnelia.ControlsNet.secFLATBOTAO()
+        Me.btnENVIAR = New Secullum.ControlsNet.secFLATBOTAO()
+        Me.btnRECEBER = New Secullum.ControlsNet.secFLATBOTAO()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage2.SuspendLayout()
         CType(Me.dgvGRADE, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -494,37 +494,37 @@ Partial Class frmCONFIGURACOES
     End Sub
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents btnCancelar As Galnelia.ControlsNet.secBOTAO
-    Friend WithEvents btnCONCLUIR As Galnelia.ControlsNet.secBOTAO
-    Friend WithEvents pnlCOMUNICANDO As Galnelia.ControlsNet.secPANEL
-    Friend WithEvents btnCANCELAR_OP As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents btnCancelar As Secullum.ControlsNet.secBOTAO
+    Friend WithEvents btnCONCLUIR As Secullum.ControlsNet.secBOTAO
+    Friend WithEvents pnlCOMUNICANDO As Secullum.ControlsNet.secPANEL
+    Friend WithEvents btnCANCELAR_OP As Secullum.ControlsNet.secBOTAO
     Friend WithEvents prbCOMUNICANDO As System.Windows.Forms.ProgressBar
     Friend WithEvents Label37 As System.Windows.Forms.Label
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
     Friend WithEvents tabGERAL As System.Windows.Forms.TabPage
     Friend WithEvents tcCONFIGS As System.Windows.Forms.TabControl
     Friend WithEvents dgvGRADE As System.Windows.Forms.DataGridView
-    Friend WithEvents btnENVIAR As Galnelia.ControlsNet.secFLATBOTAO
-    Friend WithEvents btnRECEBER As Galnelia.ControlsNet.secFLATBOTAO
+    Friend WithEvents btnENVIAR As Secullum.ControlsNet.secFLATBOTAO
+    Friend WithEvents btnRECEBER As Secullum.ControlsNet.secFLATBOTAO
     Friend WithEvents lnkLISTAR_STATUS As System.Windows.Forms.LinkLabel
-    Friend WithEvents pnlCOMU As Galnelia.ControlsNet.secPANEL
+    Friend WithEvents pnlCOMU As Secullum.ControlsNet.secPANEL
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents Label25 As System.Windows.Forms.Label
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label13 As System.Windows.Forms.Label
-    Friend WithEvents txtPORTA As Galnelia.ControlsNet.secTEXT
-    Friend WithEvents txtCHAVE As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents txtPORTA As Secullum.ControlsNet.secTEXT
+    Friend WithEvents txtCHAVE As Secullum.ControlsNet.secTEXT
     Friend WithEvents lstPORTAS As System.Windows.Forms.ListBox
-    Friend WithEvents pnlPORTA As Galnelia.ControlsNet.secPANEL
-    Friend WithEvents cboVERIFICACAO As Galnelia.ControlsNet.secCOMBOBOX
+    Friend WithEvents pnlPORTA As Secullum.ControlsNet.secPANEL
+    Friend WithEvents cboVERIFICACAO As Secullum.ControlsNet.secCOMBOBOX
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents cboESTADO As Galnelia.ControlsNet.secCOMBOBOX
+    Friend WithEvents cboESTADO As Secullum.ControlsNet.secCOMBOBOX
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Acionamento As System.Windows.Forms.Label
     Friend WithEvents nudACIONAMENTO As System.Windows.Forms.NumericUpDown
-    Friend WithEvents txtMODELO As Galnelia.ControlsNet.secTEXT
-    Friend WithEvents txtENDERECO_IP As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents txtMODELO As Secullum.ControlsNet.secTEXT
+    Friend WithEvents txtENDERECO_IP As Secullum.ControlsNet.secTEXT
     Friend WithEvents lblENDERECO_IP As System.Windows.Forms.Label
 End Class

@@ -15,6 +15,12 @@ Public Class frmCONFIGURACOES
 
 #Region "Metodos"
 
+    ' The "Comunicando" panel sits below the bottom buttons in the designer, so it is centered.
+    Private Sub AjustarTela()
+        TraduzTela(Me, Nothing)
+        CentralizarObjeto(pnlCOMU, Me)
+    End Sub
+
     Public Sub AbreConfiguracoes(equipamentoId As Integer)
 
         Try

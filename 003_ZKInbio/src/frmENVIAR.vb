@@ -113,6 +113,11 @@ Public Class frmENVIAR
 
    End Sub
 
+   Private Sub AjustarTela()
+      TraduzTela(Me, Nothing)
+      CentralizarObjeto(pnlCOMUNICANDO, Me)
+   End Sub
+
    Private Sub HabilitaLinks(ByVal Habilitar As Boolean)
 
       lnkDATA_HORA.Enabled = Habilitar

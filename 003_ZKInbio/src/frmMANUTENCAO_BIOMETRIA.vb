@@ -23,6 +23,12 @@ Public Class frmMANUTENCAO_BIOMETRIA
     ''' While the communication panel is visible an operation is still polling, so closing is
     ''' refused until HabilitarBotoes(True) hides it.
     ''' </summary>
+    Private Sub frmMANUTENCAO_BIOMETRIA_Load(sender As Object, e As EventArgs)
+        CarregarDados()
+        TraduzTela(Me, Nothing)
+        AtualizaGridSistema()
+    End Sub
+
     Private Sub frmMANUTENCAO_BIOMETRIA_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If pnlCOMUNICANDO.Visible Then
             e.Cancel = True

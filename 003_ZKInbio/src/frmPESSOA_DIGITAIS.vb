@@ -567,7 +567,7 @@ Public Class frmPESSOA_DIGITAIS
         Select Case resultadoGravacao
             Case PessoasDigitais.ResultadoGravacaoDigital.DigitalJaExiste
                 MsgBox(traducao.TraduzPalavra("Digital já existe", False, False), MsgBoxStyle.Exclamation)
-            Case PessoasDigitais.ResultadoGravacaoDigital.ValorInvalido
+            Case PessoasDigitais.ResultadoGravacaoDigital.TemplateCodigoCaracsInvalidos
                 MsgBox(traducao.TraduzPalavra("Código do Template", False, False) & " " & traducao.TraduzPalavra("contém caracteres inválidos", False, False), MsgBoxStyle.Exclamation)
             Case PessoasDigitais.ResultadoGravacaoDigital.RegistroNaoEncontrado
                 MsgBox(traducao.TraduzPalavra("Registro não encontrado", False, False), MsgBoxStyle.Exclamation)

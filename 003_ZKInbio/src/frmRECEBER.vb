@@ -30,6 +30,12 @@ Public Class frmRECEBER
 
     End Sub
 
+    Private Sub frmRECEBER_Load(ByVal sender As Object, ByVal e As EventArgs)
+        m_bancoDeDados = BancoDeDados.RetornarSessao
+        CarregarConfiguracoes()
+        TraduzTela(Me, Nothing)
+    End Sub
+
     Private Sub CarregarConfiguracoes()
 
         Try

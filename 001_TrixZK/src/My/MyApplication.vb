@@ -71,7 +71,7 @@ Namespace My
         ''' </summary>
         Private Function TestarVersaoSDK() As Boolean
             Try
-                Dim equipamento As New TrixZK.TrixZK()
+                Dim equipamento As New Global.TrixZK.TrixZK()
                 Dim versao As String = ""
 
                 equipamento.ReceberVersaoSdk(versao)

@@ -12,6 +12,7 @@ Partial Class MyApplication
             BancoDeDados.RetornarSessao().CaminhoAplicacao = My.Application.Info.DirectoryPath
             ' Keeps a trailing backslash so file names can be appended directly.
             If Not (BancoDeDados.RetornarSessao.CaminhoAplicacao.EndsWith("\")) Then BancoDeDados.RetornarSessao().CaminhoAplicacao &= "\"
+            modPRINCIPAL.caminhoAplicacao = BancoDeDados.RetornarSessao().CaminhoAplicacao
 
             ' CommandLineArgs excludes the executable name, so args(0) is the device number.
             Dim args(My.Application.CommandLineArgs.Count - 1) As String
