@@ -5,22 +5,25 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 for projeto in 001_TrixZK/src/TrixZK.vbproj 002_RegistraDLL/src/RegistraDLL.csproj 003_ZKInbio/src/ZKInbio.vbproj; do
-    dotnet build -nologo -v q "$projeto"
+    dotnet build -nologo -v q -clp:NoSummary "$projeto"
 done
 # The device SDK that reiniciaSDK copies and registers lies beside it.
 cp dist/TrixZK/zkemkeeper.dll dist/ZKTrix/
+# TrixZK starts it in the working folder "<TrixZK folder>\..\ZKTrix\", which Mono reaches as
+# "<dist>/ZKTrix\" (the last backslash kept): that name leads to ZKTrix too.
+ln -sfn ZKTrix 'dist/ZKTrix\'
 gcc -Wall -shared -fPIC -o dist/ZKInbio/libplcommpro.so stubs/plcommpro/plcommpro.c
 mkdir -p dist/digitais
 [ -f dist/psec.dat ] || sqlite3 dist/psec.dat < psec.sql
 
 # Tests, under a virtual display when there is none: the forms need one.
-for projeto in 001_TrixZK/tests/TrixZK.Tests.vbproj; do
-    dotnet build -nologo -v q "$projeto"
+for projeto in 001_TrixZK/tests/TrixZK.Tests.vbproj 003_ZKInbio/tests/ZKInbio.Tests.vbproj; do
+    dotnet build -nologo -v q -clp:NoSummary "$projeto"
 done
 executor=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 [ -n "$DISPLAY" ] || tela="xvfb-run -a"
 falhas=0
-for testes in 001_TrixZK/tests/bin/Debug/TrixZK.Tests.dll; do
+for testes in 001_TrixZK/tests/bin/Debug/TrixZK.Tests.dll 003_ZKInbio/tests/bin/Debug/ZKInbio.Tests.dll; do
     LD_LIBRARY_PATH=$PWD/dist/ZKInbio $tela mono "$executor" "$testes" -parallel none -noshadow -xml "$testes.xml" || falhas=1
 done
 # One closing line for every test run.
