@@ -17,13 +17,13 @@ mkdir -p dist/digitais
 [ -f dist/psec.dat ] || sqlite3 dist/psec.dat < psec.sql
 
 # Tests, under a virtual display when there is none: the forms need one.
-for projeto in 001_TrixZK/tests/TrixZK.Tests.vbproj 003_ZKInbio/tests/ZKInbio.Tests.vbproj; do
+for projeto in */tests/*.Tests.*proj; do
     dotnet build -nologo -v q -clp:NoSummary "$projeto"
 done
 executor=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 [ -n "$DISPLAY" ] || tela="xvfb-run -a"
 falhas=0
-for testes in 001_TrixZK/tests/bin/Debug/TrixZK.Tests.dll 003_ZKInbio/tests/bin/Debug/ZKInbio.Tests.dll; do
+for testes in */tests/bin/Debug/*.Tests.dll; do
     LD_LIBRARY_PATH=$PWD/dist/ZKInbio $tela mono "$executor" "$testes" -parallel none -noshadow -xml "$testes.xml" || falhas=1
 done
 # One closing line for every test run.
