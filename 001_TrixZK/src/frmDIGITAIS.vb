@@ -233,6 +233,8 @@ Public Class frmDIGITAIS
             .Columns("nome").HeaderText = "Nome"
             .Columns("nome").Width = 280
             .Columns("template_codigo").Visible = False
+            ' Mono makes no column for a Byte() field, and the template is read from this cell.
+            If .Columns("template") Is Nothing Then .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "template", .DataPropertyName = "template"})
             .Columns("template").Visible = False
             .Columns("dedo").HeaderText = "Dedo"
             .Columns("dedo").Width = 60
@@ -250,6 +252,8 @@ Public Class frmDIGITAIS
             .Columns("nome").HeaderText = "Nome"
             .Columns("nome").Width = 280
             .Columns("template_codigo").Visible = False
+            ' Mono makes no column for a Byte() field, and the template is read from this cell.
+            If .Columns("template") Is Nothing Then .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "template", .DataPropertyName = "template"})
             .Columns("template").Visible = False
             .Columns("dedo").HeaderText = "Dedo"
             .Columns("dedo").Width = 60

@@ -340,8 +340,8 @@ Finalizar:
 
         dgvDIGITAIS_SISTEMA.Columns("n_identificador").HeaderText = "Nº Identificador"
         dgvDIGITAIS_SISTEMA.Columns("n_identificador").Width = 120
-        dgvDIGITAIS_SISTEMA.Columns("dedoletra").HeaderText = "Dedo"
-        dgvDIGITAIS_SISTEMA.Columns("dedoletra").Width = 60
+        dgvDIGITAIS_SISTEMA.Columns("dedoLetra").HeaderText = "Dedo"
+        dgvDIGITAIS_SISTEMA.Columns("dedoLetra").Width = 60
         dgvDIGITAIS_SISTEMA.Columns("nome").HeaderText = "Nome"
 
         lblT_LOCAL.Text = tabela.Rows.Count.ToString
@@ -373,6 +373,8 @@ Finalizar:
             Next
 
             dgvDIGITAIS_EQUIPAMENTO.DataSource = lista
+            ' Mono makes no column for a Byte() field, and the template is read from this cell.
+            If dgvDIGITAIS_EQUIPAMENTO.Columns("template") Is Nothing Then dgvDIGITAIS_EQUIPAMENTO.Columns.Add(New DataGridViewTextBoxColumn With {.Name = "template", .DataPropertyName = "template"})
 
             dgvDIGITAIS_EQUIPAMENTO.Columns("dedo").Visible = False
             dgvDIGITAIS_EQUIPAMENTO.Columns("funcionario_id").Visible = False
@@ -385,8 +387,8 @@ Finalizar:
             dgvDIGITAIS_EQUIPAMENTO.Columns("n_identificador").HeaderText = "Nº Identificador"
             dgvDIGITAIS_EQUIPAMENTO.Columns("n_identificador").Width = 120
             dgvDIGITAIS_EQUIPAMENTO.Columns("nome").HeaderText = "Nome"
-            dgvDIGITAIS_EQUIPAMENTO.Columns("dedoletra").HeaderText = "Dedo"
-            dgvDIGITAIS_EQUIPAMENTO.Columns("dedoletra").Width = 60
+            dgvDIGITAIS_EQUIPAMENTO.Columns("dedoLetra").HeaderText = "Dedo"
+            dgvDIGITAIS_EQUIPAMENTO.Columns("dedoLetra").Width = 60
 
 
             traducao.TraduzGrid(dgvDIGITAIS_EQUIPAMENTO, False)
