@@ -40,7 +40,7 @@ Namespace Secullum.DBA
     Public MustInherit Class ConexaoBase
         Implements IDBConnection
 
-        Protected ReadOnly StringConexao As String
+        Public ReadOnly StringConexao As String
         Private _comando As String
         Private _tabela As String
         Private ReadOnly _campos As New List(Of KeyValuePair(Of String, Object))
