@@ -7,6 +7,7 @@ Imports System.Collections.Generic
 Imports System.Data
 Imports System.Data.Common
 Imports System.Linq
+Imports System.Text.RegularExpressions
 
 Namespace Secullum.DBA
 
@@ -87,6 +88,12 @@ Namespace Secullum.DBA
                 Using leitor = comando.ExecuteReader()
                     tabela.Load(leitor)
                 End Using
+                ' Columns are named as the query writes them, as Access does; SQLite gives the
+                ' table's own spelling.
+                For Each coluna As DataColumn In tabela.Columns
+                    Dim escrito = Regex.Match(sql, "\b" & Regex.Escape(coluna.ColumnName) & "\b", RegexOptions.IgnoreCase)
+                    If escrito.Success Then coluna.ColumnName = escrito.Value
+                Next
                 Return tabela
             End Using
         End Function
