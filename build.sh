@@ -4,6 +4,9 @@
 set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# Brazilian Windows: pt-BR culture and code page 1252 as the ANSI encoding (Mono takes it from an
+# ISO-8859-1 locale, which .ci/run generates).
+export LANG=pt_BR.ISO-8859-1
 for projeto in 001_TrixZK/src/TrixZK.vbproj 002_RegistraDLL/src/RegistraDLL.csproj 003_ZKInbio/src/ZKInbio.vbproj; do
     dotnet build -nologo -v q -clp:NoSummary "$projeto"
 done
