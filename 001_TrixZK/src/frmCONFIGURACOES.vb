@@ -257,7 +257,7 @@ Public Class frmCONFIGURACOES
     Private Sub CarregarDadosComponentesTela(ByVal equipamentoTrixZk As TrixZK)
         ' Set the type first: this fires cboTIPO_COMUNICACAO_SelectedIndexChanged, which resets
         ' the speed to 9600 and clears the IP. The device values below must be written after that.
-        cboTIPO_COMUNICACAO.SelectedValue = equipamentoTrixZk.TipoDeComunicacao
+        cboTIPO_COMUNICACAO.SelectedValue = CType(equipamentoTrixZk.TipoDeComunicacao, Byte)
 
         If (equipamentoTrixZk.TipoDeComunicacao = TipoComunicacao.Serial) Then
             cboVELOCIDADE.SelectedItem = equipamentoTrixZk.VelocidadePortaCom.ToString

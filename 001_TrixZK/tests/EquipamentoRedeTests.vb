@@ -45,6 +45,18 @@ Public Class EquipamentoRedeTests
     End Sub
 
     <Fact>
+    Public Sub TelaDeConfiguracoes_MostraOQueOArquivoGuarda()
+        Using tela As New frmCONFIGURACOES
+            tela.Show()
+            Application.DoEvents()
+            Assert.Equal(CByte(1), tela.cboTIPO_COMUNICACAO.SelectedValue)
+            Assert.Equal("127.0.0.1", tela.txtENDERECO_IP.Text)
+            Assert.Equal("6.3.1.34", tela.lblVERSAO.Text)
+            tela.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EnviarConfiguracoes_GravaOpcoesNovaChaveEReinicia()
         Dim equipamento = Aplicacao.RetornarSessao.CriarObjetoComunicacao()
         equipamento.ModoSensor = 0

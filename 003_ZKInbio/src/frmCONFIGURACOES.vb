@@ -114,8 +114,8 @@ Public Class frmCONFIGURACOES
 
     Private Sub CarregarPortasModelo()
 
-        cboESTADO.SelectedValue = m_listPortas.Item(0).Estado
-        cboVERIFICACAO.SelectedValue = m_listPortas.Item(0).Verificacao
+        cboESTADO.SelectedValue = CType(m_listPortas.Item(0).Estado, Byte)
+        cboVERIFICACAO.SelectedValue = CType(m_listPortas.Item(0).Verificacao, Byte)
 
         nudACIONAMENTO.Value = m_listPortas.Item(0).Acionamento
 

@@ -37,6 +37,17 @@ Public Class PainelTests
     End Sub
 
     <Fact>
+    Public Sub TelaDeConfiguracoes_MostraAPrimeiraPortaGuardada()
+        File.WriteAllText(_ambiente.Pasta & "000001.cfg", "inBIO260\127.0.0.1\4370\\2\2,6,5\1,1,3\1,1,0\1,1,0")
+        Using tela As New frmCONFIGURACOES
+            tela.Show()
+            Application.DoEvents()
+            Assert.Equal({CByte(2), CByte(6)}, {tela.cboESTADO.SelectedValue, tela.cboVERIFICACAO.SelectedValue})
+            tela.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EnviaConfiguracoes_SoDepoisDeReceberGravaIpChavePortasEHorarios()
         Assert.StartsWith("Para enviar as configurações", _comunicacao.EnviaConfiguracoes(_dados).Mensagem)
 
