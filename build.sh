@@ -27,7 +27,7 @@ executor=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.co
 [ -n "$DISPLAY" ] || tela="xvfb-run -a"
 falhas=0
 for testes in */tests/bin/Debug/*.Tests.dll; do
-    LD_LIBRARY_PATH=$PWD/dist/ZKInbio $tela mono "$executor" "$testes" -parallel none -noshadow -xml "$testes.xml" || falhas=1
+    LD_LIBRARY_PATH=$PWD/dist/ZKInbio timeout 1200 $tela mono "$executor" "$testes" -parallel none -noshadow -xml "$testes.xml" || falhas=1
 done
 # One closing line for every test run.
 python3 - <<'FIM'

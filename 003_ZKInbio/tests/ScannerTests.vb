@@ -16,8 +16,13 @@ Public Class ScannerTests
         _ambiente.Executar("insert into funcionarios (id, n_identificador, nome) values (1, '123', 'Ana Lima')")
         _ambiente.Executar("insert into configs (nome, valor) values ('PastaDigitais', @p0)", _ambiente.Arquivo("imagens") & "/")
         Directory.CreateDirectory(_ambiente.Arquivo("imagens"))
-        Dedo(Function(x, y) Math.Sin(Math.Sqrt((x - 64) ^ 2 + (y - 64) ^ 2) / 3))
+        Dedo(Aneis(1))
     End Sub
+
+    ' A finger of rings; a lighter press (smaller intensidade) gives a poorer image of it.
+    Private Shared Function Aneis(intensidade As Double) As Func(Of Integer, Integer, Double)
+        Return Function(x, y) intensidade * Math.Sin(Math.Sqrt((x - 64) ^ 2 + (y - 64) ^ 2) / 3)
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.SetEnvironmentVariable(ZKFPEngX.VARIAVEL_DEDO, Nothing)
@@ -45,14 +50,20 @@ Public Class ScannerTests
             tela.Show()
             Application.DoEvents()
 
+            Dedo(Aneis(0.6))
             tela.btnINCLUIR.PerformClick()
             tela.cmdCAPTURAR.PerformClick()
+            ' The same finger pressed more lightly: it matches, with a lower quality, so the first
+            ' capture stays the best one.
+            Dedo(Aneis(0.53))
             tela.cmdCAPTURAR.PerformClick()
+            Dim qualidades = {CInt(tela.pnlDIG_CAPS.Controls(3).Text), CInt(tela.pnlDIG_CAPS.Controls(7).Text)}
+            Assert.InRange(qualidades(1), 70, qualidades(0) - 1)
             tela.cmdCAP_OK.PerformClick()
             tela.btnDIG_OK.PerformClick()
 
             Dim gravada = _ambiente.Consultar("select id, template_codigo, dedo, template_qualidade, inclusao_usu_id from funcionarios_digitais").Rows(0)
-            Assert.Equal({"ZK-123-0", "0", "100", "3"}, {CStr(gravada(1)), CStr(gravada(2)), CStr(gravada(3)), CStr(gravada(4))})
+            Assert.Equal({"ZK-123-0", "0", qualidades(0).ToString(), "3"}, {CStr(gravada(1)), CStr(gravada(2)), CStr(gravada(3)), CStr(gravada(4))})
             Assert.Equal({gravada(0) & "-0.png", gravada(0) & "-1.png"}, Directory.GetFiles(_ambiente.Arquivo("imagens")).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
             Assert.Equal("A", tela.dgvLISTA_DIGITAIS.Rows(0).Cells("dedo_nome").Value)
 
