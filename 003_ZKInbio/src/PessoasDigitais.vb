@@ -222,7 +222,7 @@ Imports Secullum.DBA
         If modPRINCIPAL.usuarioId = 0 Then
             Return ResultadoExclusaoDigital.UsuarioNaoEncontrado
         End If
-        ' Only rows of type Digital_PRIOX are looked up here, and only the first id's images
+        ' Only rows of type ZK are looked up here, and only the first id's images
         ' are removed. The delete below filters by template code alone, whatever the biometry
         ' type.
         Dim tabela As DataTable = m_bancoDeDados.RetornaTabela("select id from funcionarios_digitais where template_codigo = '" & templateCodigo.Replace("'", "''") & "' and tipo_biometria = " & TiposBiometrias.ZK)
