@@ -168,11 +168,7 @@ Namespace zkemkeeper
         End Function
 
         Public Function SSR_SetUserInfo(maquina As Integer, id As String, nome As String, senha As String, privilegio As Integer, habilitado As Boolean) As Boolean Implements CZKEM.SSR_SetUserInfo
-            If _arquivo Is Nothing Then Return False
-            Dim linhas = Ler(_arquivo).Where(Function(l) Not l.StartsWith("user=" & id & vbTab)).ToList()
-            linhas.Add("user=" & String.Join(vbTab, id, nome, senha, privilegio, habilitado, _cartao))
-            File.WriteAllLines(_arquivo, linhas)
-            Return True
+            Return Substituir("user=" & id & vbTab, "user=" & String.Join(vbTab, id, nome, senha, privilegio, habilitado, _cartao))
         End Function
 
         Public Function ReadAllUserID(maquina As Integer) As Boolean Implements CZKEM.ReadAllUserID
@@ -246,11 +242,7 @@ Namespace zkemkeeper
         End Function
 
         Public Function SetUserTmpExStr(maquina As Integer, id As String, dedo As Integer, flag As Integer, template As String) As Boolean Implements CZKEM.SetUserTmpExStr
-            If _arquivo Is Nothing Then Return False
-            Dim linhas = Ler(_arquivo).Where(Function(l) Not l.StartsWith("tmp=" & id & vbTab & dedo & vbTab)).ToList()
-            linhas.Add("tmp=" & String.Join(vbTab, id, dedo, flag, template))
-            File.WriteAllLines(_arquivo, linhas)
-            Return True
+            Return Substituir("tmp=" & id & vbTab & dedo & vbTab, "tmp=" & String.Join(vbTab, id, dedo, flag, template))
         End Function
 
         Public Function DelUserTmp(maquina As Integer, id As Integer, dedo As Integer) As Boolean Implements CZKEM.DelUserTmp
@@ -291,9 +283,14 @@ Namespace zkemkeeper
         End Function
 
         Private Function Alterar(nome As String, valor As String) As Boolean
+            Return Substituir(nome & "=", nome & "=" & valor)
+        End Function
+
+        ' The line that starts with the prefix, if any, gives way to the new one.
+        Private Function Substituir(prefixo As String, linha As String) As Boolean
             If _arquivo Is Nothing Then Return False
-            Dim linhas = Ler(_arquivo).Where(Function(l) Not l.StartsWith(nome & "=")).ToList()
-            linhas.Add(nome & "=" & valor)
+            Dim linhas = Ler(_arquivo).Where(Function(l) Not l.StartsWith(prefixo)).ToList()
+            linhas.Add(linha)
             File.WriteAllLines(_arquivo, linhas)
             Return True
         End Function
