@@ -40,6 +40,10 @@ Public Class frmCONFIGURACOES
         ' The designer leaves the panel at the bottom right corner, so it is centered here before
         ' its first use.
         Aplicacao.CentralizarObjeto(pnlCOMUNICACAO, Me)
+        ' Mono anchors the status grid and its link before the designer sizes their tab page, which
+        ' leaves them outside it, so they are put back in the page.
+        dgvGRADE.Size = New Size(tabSTATUS.Width - 38, tabSTATUS.Height - 42)
+        lnkLISTAR_STATUS.Top = dgvGRADE.Bottom + 3
 
         Traducao._traducao.TraduzTela(Me, Nothing, False, False)
 

@@ -19,6 +19,10 @@ Public Class frmCONFIGURACOES
     Private Sub AjustarTela()
         TraduzTela(Me, Nothing)
         CentralizarObjeto(pnlCOMU, Me)
+        ' Mono anchors the status grid and its link before the designer sizes their tab page, which
+        ' leaves them outside it, so they are put back in the page.
+        dgvGRADE.Size = New Size(TabPage2.Width - 36, TabPage2.Height - 122)
+        lnkLISTAR_STATUS.Top = dgvGRADE.Bottom + 3
     End Sub
 
     Public Sub AbreConfiguracoes(equipamentoId As Integer)
