@@ -19,16 +19,18 @@ Public Class frmMANUTENCAO_BIOMETRIA
     End Sub
 
 #Region "Eventos do Formulário"
-    ''' <summary>
-    ''' While the communication panel is visible an operation is still polling, so closing is
-    ''' refused until HabilitarBotoes(True) hides it.
-    ''' </summary>
     Private Sub frmMANUTENCAO_BIOMETRIA_Load(sender As Object, e As EventArgs)
         CarregarDados()
         TraduzTela(Me, Nothing)
         AtualizaGridSistema()
+        ' The designer leaves the "Comunicando" panel at the right edge, so it is centered.
+        CentralizarObjeto(pnlCOMUNICANDO, Me)
     End Sub
 
+    ''' <summary>
+    ''' While the communication panel is visible an operation is still polling, so closing is
+    ''' refused until HabilitarBotoes(True) hides it.
+    ''' </summary>
     Private Sub frmMANUTENCAO_BIOMETRIA_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If pnlCOMUNICANDO.Visible Then
             e.Cancel = True
