@@ -20,7 +20,7 @@ Public Class frmREJEITADOS
 
     Private Sub AjustarTela()
         ' Columns are added before binding; the grid generates its columns in this order, so
-        ' indexes 0-2 below mean name, PIS and reason.
+        ' indexes 0-2 in Load mean name, PIS and reason.
         _dataTableRejeitados = New DataTable()
         _dataTableRejeitados.Columns.Add("nome", GetType(String))
         _dataTableRejeitados.Columns.Add("pis", GetType(String))
@@ -28,12 +28,6 @@ Public Class frmREJEITADOS
 
         With dgvGRADE
             .DataSource = _dataTableRejeitados
-            .Columns(0).Width = 250
-            .Columns(0).HeaderText = "Nome"
-            .Columns(1).Width = 120
-            .Columns(1).HeaderText = "PIS"
-            .Columns(2).Width = 350
-            .Columns(2).HeaderText = "Motivo"
         End With
     End Sub
 
@@ -91,7 +85,16 @@ Public Class frmREJEITADOS
     End Sub
 
     Private Sub frmREJEITADOS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Runs at Load, after the constructor has set the Portuguese texts.
+        ' Mono makes the grid's columns again when the form is created, so they are set up here.
+        With dgvGRADE
+            .Columns(0).Width = 250
+            .Columns(0).HeaderText = "Nome"
+            .Columns(1).Width = 120
+            .Columns(1).HeaderText = "PIS"
+            .Columns(2).Width = 350
+            .Columns(2).HeaderText = "Motivo"
+        End With
+        ' Runs at Load, after the Portuguese texts are set.
         _traducao.TraduzTela(Me, Nothing, False, False)
     End Sub
 End Class
