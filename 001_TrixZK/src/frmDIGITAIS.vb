@@ -261,6 +261,10 @@ Public Class frmDIGITAIS
             .Columns("estado").Visible = False
         End With
 
+        ' Mono raises no RowsAdded or RowsRemoved for bound rows, so the totals also follow the tables.
+        AddHandler _dataTableDigitaisSistema.DefaultView.ListChanged, Sub() AtualizarContagemDigitais(lblTOTAL_BIO_LOCAL, _dataTableDigitaisSistema)
+        AddHandler _dataTableDigitaisEquipamento.DefaultView.ListChanged, Sub() AtualizarContagemDigitais(lblTOTAL_BIO_EQUIP, _dataTableDigitaisEquipamento)
+
         '################ TRADUZINDO A TELA ################
         Traducao._traducao.TraduzTela(Me, ToolTip1, False, False)
 

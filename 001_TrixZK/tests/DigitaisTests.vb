@@ -32,12 +32,15 @@ Public Class DigitaisTests
             tela.Show()
             Application.DoEvents()
             Assert.Equal({"5 Bruno Reis A"}, Linhas(tela.dgvLOCAIS))
+            Assert.Equal("1", tela.lblTOTAL_BIO_LOCAL.Text)
 
             tela.btnLISTAR.PerformClick()
             Assert.Equal({"123 Ana Lima C"}, Linhas(tela.dgvEQUIP))
+            Assert.Equal("1", tela.lblTOTAL_BIO_EQUIP.Text)
 
             tela.btnRECEBER.PerformClick()
             Assert.Equal({"123 Ana Lima C", "5 Bruno Reis A"}, Linhas(tela.dgvLOCAIS))
+            Assert.Equal("2", tela.lblTOTAL_BIO_LOCAL.Text)
             Assert.Equal("TEMPLATEANA", Text.Encoding.ASCII.GetString(CType(_ambiente.Consultar("select template from funcionarios_digitais where template_codigo = 'TrixZK-123-2-1'").Rows(0)(0), Byte())))
 
             tela.dgvLOCAIS.ClearSelection()
@@ -49,6 +52,7 @@ Public Class DigitaisTests
             ' "Apagar" after the user confirms.
             GetType(frmDIGITAIS).GetMethod("ApagarDigitaisSistema", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tela, Nothing)
             Assert.Equal({"123 Ana Lima C"}, Linhas(tela.dgvLOCAIS))
+            Assert.Equal("1", tela.lblTOTAL_BIO_LOCAL.Text)
             Assert.Equal(2, _ambiente.Consultar("select id from funcionarios_digitais").Rows.Count)
             tela.Close()
         End Using
