@@ -508,16 +508,18 @@ FalhaAoReceberConfig:
 
             RaiseEvent AtualizarStatusComunicacao(CStr(listaMarcacoes.Count) & " " & Traducao._traducao.TraduzPalavra("registros recebidos"))
 
+            ' registros.txt is written before the device log is cleared. A write error goes to the
+            ' Catch below, and the records stay on the device for the next collection.
+            SalvarMarcacoesNoArquivo(listaMarcacoes)
+
             If TipoDeComunicacao <> TipoComunicacao.ArquivosUsb Then
-                ' The device log is cleared before registros.txt is written. The file is still
-                ' written when clearing fails, and the error stays in resposta.
+                ' When clearing fails, the file is already written and the error stays in
+                ' resposta.
                 If _dllTrixZk.ClearGLog(CodigoEquipamento) = False Then
                     resposta.ErroComunicacao = True
                     resposta.MensagemErro = Traducao._traducao.TraduzPalavra("Falha ao apagar registros")
                 End If
             End If
-
-            SalvarMarcacoesNoArquivo(listaMarcacoes)
         Catch ex As Exception
             GravarErro(ex)
             resposta.ErroComunicacao = True
@@ -929,19 +931,19 @@ FalhaAoReceberConfig:
                     Dim funcionario As New Funcionario
 
                     ' Fixed-width layout of fun_sai.txt: id in columns 0-19, name 24-73, PIS
-                    ' 74-84, password 96-101, provisional number 105-124. Any line that passes the
-                    ' length check must reach column 102, or Substring throws and the exception
-                    ' leaves this method.
+                    ' 74-84, password 96-101, provisional number 105-124. A shorter line is padded
+                    ' with spaces, so the fields it lacks are read as empty.
+                    linha = linha.PadRight(105)
                     funcionario.NumeroIdentificador = FuncoesString.TirarZerosEsquerda(linha.Substring(0, 20))
                     funcionario.Nome = linha.Substring(24, 50).Trim
                     ' PIS is zero-padded to 11 digits: "123" becomes "00000000123".
                     funcionario.Pis = linha.Substring(74, 11).Trim.PadLeft(11, "0"c)
                     funcionario.Senha = FuncoesString.TirarZerosEsquerda(linha.Substring(96, 6))
 
-                    ' When present, the provisional number must fill all 20 characters, which
-                    ' means a line length of 125.
+                    ' The provisional number starts at column 105 and is read only when the line
+                    ' reaches it.
                     If linha.Length > 105 Then
-                        funcionario.NumeroProvisorio = FuncoesString.TirarZerosEsquerda(linha.Substring(105, 20))
+                        funcionario.NumeroProvisorio = FuncoesString.TirarZerosEsquerda(linha.PadRight(125).Substring(105, 20))
                     End If
 
                     listaFuncionarios.Add(funcionario)
@@ -1064,11 +1066,10 @@ FalhaAoReceberConfig:
         Try
             Dim linha As New System.Text.StringBuilder
 
-            ' The file is opened in append mode, so registros.txt grows across runs.
+            ' The file is opened in append mode, so registros.txt grows across runs. All the lines
+            ' are built first and written at once, so a failure leaves the file as it was.
             Using escritorArquivo As New System.IO.StreamWriter(RetornarSessao.CaminhoAplicacao & "registros.txt", True)
                 For Each marcacao In listaMarcacoes
-                    linha.Length = 0
-
                     ' Line layout: date, time, "E"/"S", the 20-character Matricula, the two-digit
                     ' equipment code and "L"/"N", each followed by one space. The "/" in the
                     ' format is the current culture's date separator.
@@ -1085,8 +1086,8 @@ FalhaAoReceberConfig:
                     If IsNumeric(marcacao.Matricula) Then
                         ' A numeric Matricula is left-padded with zeros to 20 characters, so "123"
                         ' becomes 17 zeros followed by "123". Other values are padded with spaces.
-                        ' A Matricula longer than 20 characters makes StrDup throw, which ends the
-                        ' write in the Catch.
+                        ' A Matricula longer than 20 characters makes StrDup throw before anything
+                        ' is written, and the error reaches the caller.
                         linha.Append(StrDup(20 - marcacao.Matricula.Length, "0"c))
                     Else
                         linha.Append(StrDup(20 - marcacao.Matricula.Length, " "c))
@@ -1103,12 +1104,14 @@ FalhaAoReceberConfig:
                         linha.Append("L ")
                     End If
 
-                    escritorArquivo.WriteLine(linha.ToString)
+                    linha.AppendLine()
                 Next
+                escritorArquivo.Write(linha.ToString)
             End Using
 
         Catch ex As Exception
             GravarErro(ex)
+            Throw
         End Try
     End Sub
 

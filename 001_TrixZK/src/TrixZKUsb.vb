@@ -104,7 +104,6 @@ Public Class TrixZKUsb
     Private Const NOME_ARQUIVO_DIGITAIS As String = "template.fp10.1"
 
     Private m_funcionariosArquivoUsb As List(Of Funcionario)
-    Private m_quantidadeFuncionariosNovosArquivoUsb As Integer
     Private m_cancelar As Boolean
 
     Public Sub New()
@@ -431,7 +430,6 @@ Public Class TrixZKUsb
     Public Function GravarDigitais(ByVal caminhoArquivo As String, ByVal funcionarios As List(Of Funcionario)) As RespostaOffline
 
         m_cancelar = False
-        m_quantidadeFuncionariosNovosArquivoUsb = 0
 
         ' user.dat is read first so that BuscarFuncionarioPin can map NumeroIdentificador to
         ' the PIN already stored on the device.
@@ -632,11 +630,15 @@ Public Class TrixZKUsb
 
         ' Não encontrou o usuário, atribui o próximo PIN disponível para ele
         If funcionario Is Nothing Then
-            m_quantidadeFuncionariosNovosArquivoUsb += 1
-            ' A new PIN is the number of users in user.dat plus a running count. With 40
-            ' users, the first unknown employee gets 41 and the next gets 42. The count is
-            ' reset at the start of each GravarDigitais call.
-            funcionarioPin = Convert.ToUInt16(m_funcionariosArquivoUsb.Count + m_quantidadeFuncionariosNovosArquivoUsb)
+            ' A new PIN is the first one above the number of known users that no user has. With
+            ' 40 users, the first unknown employee gets 41 and the next gets 42, skipping any PIN
+            ' in use. The employee joins the list, so all their fingerprints get that PIN; the
+            ' list is read from user.dat again at the start of each GravarDigitais call.
+            funcionarioPin = Convert.ToUInt16(m_funcionariosArquivoUsb.Count + 1)
+            While m_funcionariosArquivoUsb.Exists(Function(x) x.Pin = funcionarioPin.ToString)
+                funcionarioPin += 1US
+            End While
+            m_funcionariosArquivoUsb.Add(New Funcionario With {.NumeroIdentificador = numeroIdentificador, .Pin = funcionarioPin.ToString})
         Else
             funcionarioPin = Convert.ToUInt16(funcionario.Pin)
         End If

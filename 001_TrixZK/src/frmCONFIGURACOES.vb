@@ -12,8 +12,8 @@ Public Class frmCONFIGURACOES
     ''' </summary>
     Private _threadComunicacao As Thread
     ''' <summary>
-    ''' Set by any edit handler and cleared after loading, sending or receiving. Concluir uses it to
-    ''' decide whether to send or save.
+    ''' Set by any edit handler and cleared after loading, or after a send or receive that succeeds.
+    ''' Concluir uses it to decide whether to send or save.
     ''' </summary>
     Private _alterouDados As Boolean
 
@@ -93,7 +93,6 @@ Public Class frmCONFIGURACOES
             Return
         End If
         ExecutarThreadComunicacao(New Thread(AddressOf ReceberConfiguracoes))
-        _alterouDados = False
     End Sub
 
     Private Sub btnENVIAR_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnENVIAR.Click
@@ -101,10 +100,12 @@ Public Class frmCONFIGURACOES
             Return
         End If
         ExecutarThreadComunicacao(New Thread(AddressOf EnviarConfiguracoes))
-        _alterouDados = False
     End Sub
 
     Private Sub lnkLISTAR_STATUS_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles lnkLISTAR_STATUS.LinkClicked
+        If (Not ConsistirDados()) Then
+            Return
+        End If
         ExecutarThreadComunicacao(New Thread(AddressOf ReceberStatusDoEquipamento))
     End Sub
 
@@ -134,7 +135,10 @@ Public Class frmCONFIGURACOES
         If (resposta.ErroComunicacao) Then
             MsgBox(resposta.MensagemErro, MsgBoxStyle.Critical)
         Else
-            Invoke(Sub() _equipamentoTrixZk.SalvarConfiguracoesNoArquivo())
+            Invoke(Sub()
+                       _equipamentoTrixZk.SalvarConfiguracoesNoArquivo()
+                       _alterouDados = False
+                   End Sub)
             MsgBox(Traducao._traducao.TraduzPalavra("Configurações enviadas com êxito. O equipamento foi reiniciado automaticamente.", False, False), MsgBoxStyle.Information)
         End If
     End Sub
@@ -142,6 +146,7 @@ Public Class frmCONFIGURACOES
     Private Sub ReceberStatusDoEquipamento()
         Dim tabela As New DataTable
         _equipamentoTrixZk = Aplicacao.RetornarSessao.CriarObjetoComunicacao
+        Invoke(Sub() PrepararDadosParaRecebimento(_equipamentoTrixZk))
         Dim resposta As RespostaOffline = _equipamentoTrixZk.ReceberStatusDoEquipamento(tabela)
 
         If (resposta.ErroComunicacao) Then
@@ -385,8 +390,7 @@ Public Class frmCONFIGURACOES
     ''' <summary>
     ''' Runs the worker but keeps pumping messages with DoEvents until it ends. The workers Invoke
     ''' back onto this thread, so a plain Join here would deadlock. Callers resume only after the
-    ''' thread finishes, which is why the button handlers reset _alterouDados after this call
-    ''' returns.
+    ''' thread finishes.
     ''' </summary>
     Private Sub ExecutarThreadComunicacao(ByVal threadComunicacao As Thread)
         ' DoEvents lets clicks through while the worker runs, so the inputs and buttons are
@@ -409,6 +413,9 @@ Public Class frmCONFIGURACOES
 
     Private Sub HabilitarCampos(ByVal habilitar As Boolean)
         cboTIPO_COMUNICACAO.Enabled = habilitar
+        ' The speed and the IP are editable again only for the type that uses them.
+        cboVELOCIDADE.Enabled = habilitar AndAlso CType(cboTIPO_COMUNICACAO.SelectedValue, TipoComunicacao) = TipoComunicacao.Serial
+        txtENDERECO_IP.Enabled = habilitar AndAlso CType(cboTIPO_COMUNICACAO.SelectedValue, TipoComunicacao) = TipoComunicacao.TcpIP
         txtPORTA.Enabled = habilitar
         txtCHAVE_COMUNICACAO.Enabled = habilitar
 

@@ -139,6 +139,8 @@ Public Class frmDIGITAIS
         If dgvEQUIP.SelectedRows.Count = 0 Then
             Exit Sub
         End If
+
+        _cancelarOperacao = False
         ExecutarThreadComunicacao(New Threading.Thread(AddressOf ReceberDigitaisEquipamento))
     End Sub
 
@@ -153,6 +155,7 @@ Public Class frmDIGITAIS
         End If
 
         'Executa a apagação e atualizando o grid
+        _cancelarOperacao = False
         If _equipamentoTrixZk.TipoDeComunicacao = TipoComunicacao.ArquivosUsb Then
             ExecutarThreadComunicacao(New Threading.Thread(AddressOf ApagarDigitaisGridEquipamento))
         Else
@@ -457,7 +460,9 @@ Public Class frmDIGITAIS
                     Dim dedo As Integer = Asc(row.Item("dedo").ToString) - 65
                     If digital.Dedo = dedo Then
                         'Achou a digital, apenas atualiza
-                        row.Item("template") = digital.Template
+                        Me.Invoke(Sub()
+                                      row.Item("template") = digital.Template
+                                  End Sub)
                         digitalEncontrada = True
                         Exit For
                     End If
@@ -639,6 +644,14 @@ Public Class frmDIGITAIS
         AtualizarStatusComunicacao(Traducao._traducao.TraduzPalavra("Recebendo biometrias", False, False))
 
         For Each rowDgv As DataGridViewRow In dgvEQUIP.SelectedRows
+            If _cancelarOperacao Then
+                MsgBox(Traducao._traducao.TraduzPalavra("Processo cancelado", False, False), MsgBoxStyle.Information)
+                Me.Invoke(Sub()
+                              btnCANCELAR_COMUNICACAO.Enabled = True
+                          End Sub)
+                Exit For
+            End If
+
             ' Shows, for example, "Recebendo 3 de 10". The index is raised on every path, skipped
             ' rows included, so it stays equal to the row position.
             AtualizarStatusComunicacao(Traducao._traducao.TraduzPalavra("Recebendo", False, False) & " " & (indiceRegistroLido + 1) & " " & Traducao._traducao.TraduzPalavra("de", False, False) & " " & registrosTotal)
@@ -667,9 +680,12 @@ Public Class frmDIGITAIS
             End If
 
             'Incluindo o id do funcionário
-            rowDgv.Cells("funcionario_id").Value = CType(dataTable.Rows(0).Item("id"), Integer)
-            rowDgv.Cells("nome").Value = dataTable.Rows(0).Item("nome")
-            rowDgv.Cells("estado").Value = dataTable.Rows(0).Item("estado")
+            ' The cells belong to the grid, so they are written on the UI thread.
+            Me.Invoke(Sub()
+                          rowDgv.Cells("funcionario_id").Value = CType(dataTable.Rows(0).Item("id"), Integer)
+                          rowDgv.Cells("nome").Value = dataTable.Rows(0).Item("nome")
+                          rowDgv.Cells("estado").Value = dataTable.Rows(0).Item("estado")
+                      End Sub)
 
             'Atualiza ou insere a digital
             dataTable = conexaoBanco.RetornaTabela("select id from funcionarios_digitais where template_codigo = '" & Replace(rowDgv.Cells("template_codigo").Value.ToString, "'", "''") & "'", 0)

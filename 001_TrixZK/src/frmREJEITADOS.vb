@@ -49,7 +49,10 @@ Public Class frmREJEITADOS
         ' file names.
         dlgSalvar.FileName = String.Format("ListaRejeitados {0}.txt", Now.ToString("dd-MM-yy HH-mm-ss"))
         dlgSalvar.Filter = _traducao.TraduzPalavra("Arquivos Texto", False, False) & " (*.txt)|*.txt|" & _traducao.TraduzPalavra("Todos os arquivos", False, False) & " (*.*)|*.*"
-        If dlgSalvar.ShowDialog <> Windows.Forms.DialogResult.OK Then Return
+        If dlgSalvar.ShowDialog <> Windows.Forms.DialogResult.OK Then
+            dlgSalvar.Dispose()
+            Return
+        End If
 
         btnSALVAR.Enabled = False
         Cursor = Cursors.WaitCursor
@@ -69,9 +72,10 @@ Public Class frmREJEITADOS
                 Next
             End Using
         Catch ex As Exception
-            ' The error is only logged, and execution continues so the cursor and button are
+            ' The error is logged and shown, and execution continues so the cursor and button are
             ' restored.
             GravarErro(ex)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
         dlgSalvar.Dispose()

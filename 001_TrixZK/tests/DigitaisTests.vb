@@ -19,6 +19,7 @@ Public Class DigitaisTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Control.CheckForIllegalCrossThreadCalls = False
         _ambiente.Dispose()
     End Sub
 
@@ -28,6 +29,8 @@ Public Class DigitaisTests
 
     <Fact>
     Public Sub Tela_ListaRecebeEnviaEApagaDigitais()
+        ' The workers must touch the grids only through Invoke: any other access throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Using tela As New frmDIGITAIS
             tela.Show()
             Application.DoEvents()
@@ -82,6 +85,33 @@ Public Class DigitaisTests
 
         Assert.True(equipamento.EhPlataformaTFT)
         Assert.Equal({"05/03/2024 08:01:02 E                  A12 01 L "}, File.ReadAllLines(_ambiente.Pasta & "registros.txt"))
+
+        ' An id longer than registros.txt's 20 columns: nothing is written, and the device keeps
+        ' its records.
+        Dim registros = {"log=B7" & vbTab & "1" & vbTab & "0" & vbTab & "2024-03-06 08:00:00" & vbTab & "0", "log=" & New String("9"c, 21) & vbTab & "1" & vbTab & "0" & vbTab & "2024-03-06 08:05:00" & vbTab & "0"}
+        File.AppendAllLines(DISPOSITIVO, registros)
+        Assert.True(equipamento.ReceberMarcacoes().ErroComunicacao)
+        Assert.Equal(registros, File.ReadAllLines(DISPOSITIVO).Where(Function(l) l.StartsWith("log=")))
+        Assert.Equal({"05/03/2024 08:01:02 E                  A12 01 L "}, File.ReadAllLines(_ambiente.Pasta & "registros.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub Receber_PodeSerCancelado()
+        File.AppendAllLines(DISPOSITIVO, {"tmp=123" & vbTab & "3" & vbTab & "1" & vbTab & "OUTRA"})
+        Using respostas As New Mensagens, tela As New frmDIGITAIS
+            tela.Show()
+            Application.DoEvents()
+            tela.btnLISTAR.PerformClick()
+            tela.dgvEQUIP.SelectAll()
+            ' Cancelar is pressed while the first of the two fingerprints is received.
+            AddHandler tela.lblSTATUS_COMUNICACAO.TextChanged, Sub() If tela.lblSTATUS_COMUNICACAO.Text = "Recebendo 1 de 2" Then tela.btnCANCELAR_COMUNICACAO.PerformClick()
+            tela.btnRECEBER.PerformClick()
+
+            Assert.Equal({"Processo cancelado"}, respostas.Textos)
+            Assert.True(tela.btnCANCELAR_COMUNICACAO.Enabled)
+            tela.Close()
+        End Using
+        Assert.Equal(1, _ambiente.Consultar("select id from funcionarios_digitais where template_codigo like 'TrixZK-123-%'").Rows.Count)
     End Sub
 
 End Class

@@ -57,6 +57,32 @@ Public Class EquipamentoRedeTests
     End Sub
 
     <Fact>
+    Public Sub TelaDeConfiguracoes_ListaOStatusDoEnderecoNaTelaEGuardaOQueNaoFoiEnviado()
+        File.Move(DISPOSITIVO, "127.0.0.3-4370.txt")
+        Using respostas As New Mensagens(DialogResult.No)
+            Using tela As New frmCONFIGURACOES
+                tela.Show()
+                Application.DoEvents()
+                tela.txtENDERECO_IP.Text = "127.0.0.3"
+                GetType(frmCONFIGURACOES).GetMethod("lnkLISTAR_STATUS_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tela, {Nothing, Nothing})
+                tela.Close()
+            End Using
+
+            ' The send fails, as no device answers at 127.0.0.1; Concluir still offers the change, and
+            ' saves it when the user declines to send it.
+            Using tela As New frmCONFIGURACOES
+                tela.Show()
+                Application.DoEvents()
+                tela.nudRELE.Value = 9
+                tela.btnENVIAR.PerformClick()
+                tela.btnCONCLUIR.PerformClick()
+            End Using
+            Assert.Equal({"Status recebido com êxito", "Falha ao conectar com o equipamento", "Algumas configurações foram alteradas. Deseja enviá-las agora ao equipamento?"}, respostas.Textos)
+        End Using
+        Assert.Equal(9, Aplicacao.RetornarSessao.CriarObjetoComunicacao().Rele)
+    End Sub
+
+    <Fact>
     Public Sub EnviarConfiguracoes_GravaOpcoesNovaChaveEReinicia()
         Dim equipamento = Aplicacao.RetornarSessao.CriarObjetoComunicacao()
         equipamento.ModoSensor = 0
@@ -108,14 +134,15 @@ Public Class EquipamentoRedeTests
 
     <Fact>
     Public Sub EnviarFuncionarios_EnviaOsValidosERejeitaOsSemNumero()
-        File.WriteAllLines(_ambiente.Pasta & "fun_sai.txt", {Linha("123", "Ana Lima", "4321", "555"), Linha("", "Sem Número"), Linha("12A", "Letra")})
+        ' A line cut short after the name still gives an employee.
+        File.WriteAllLines(_ambiente.Pasta & "fun_sai.txt", {Linha("123", "Ana Lima", "4321", "555"), Linha("", "Sem Número"), Linha("12A", "Letra"), Linha("77", "Curto").Substring(0, 29)})
 
         Dim resposta = Aplicacao.RetornarSessao.CriarObjetoComunicacao().EnviarFuncionarios()
 
         Assert.False(resposta.ErroComunicacao)
         Assert.Equal({"Sem Número", "Letra"}, resposta.ListaFuncionariosRejeitados.Select(Function(f) f.Nome))
-        Assert.Equal({"user=123" & vbTab & "Ana Lima" & vbTab & "4321" & vbTab & "0" & vbTab & "True" & vbTab & "123"}, Estado().Where(Function(l) l.StartsWith("user=")))
-        Assert.Equal({"12345678901"}, File.ReadAllLines(_ambiente.Pasta & "envio_ok.txt"))
+        Assert.Equal({"user=123" & vbTab & "Ana Lima" & vbTab & "4321" & vbTab & "0" & vbTab & "True" & vbTab & "123", "user=77" & vbTab & "Curto" & vbTab & vbTab & "0" & vbTab & "True" & vbTab & "77"}, Estado().Where(Function(l) l.StartsWith("user=")))
+        Assert.Equal({"12345678901", "00000000000"}, File.ReadAllLines(_ambiente.Pasta & "envio_ok.txt"))
     End Sub
 
     <Fact>

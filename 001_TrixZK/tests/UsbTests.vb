@@ -79,9 +79,13 @@ Public Class UsbTests
             Executar(tela, "EnviarDigitaisEquipamento")
             Assert.Equal(3, tela.dgvEQUIP.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
 
+            ' "Apagar", confirmed, after a cancel of an earlier operation.
+            GetType(frmDIGITAIS).GetMethod("btnCANCELAR_COMUNICACAO_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tela, {Nothing, Nothing})
             tela.dgvEQUIP.ClearSelection()
             tela.dgvEQUIP.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("n_identificador").Value) = "77").Selected = True
-            Executar(tela, "ApagarDigitaisGridEquipamento")
+            Using New Mensagens(DialogResult.Yes)
+                tela.btnAPAGAR_EQUIP.PerformClick()
+            End Using
             Executar(tela, "SalvarDigitaisArquivoUsb")
             tela.Close()
         End Using
@@ -109,15 +113,18 @@ Public Class UsbTests
     End Sub
 
     <Fact>
-    Public Sub NovosFuncionarios_RecebemOsProximosPins()
+    Public Sub NovosFuncionarios_RecebemOsProximosPinsLivres()
+        ' user.dat holds PINs 3 and 45; employee 10 has two fingerprints.
+        File.WriteAllLines(_ambiente.Pasta & "fun_sai.txt", {Linha("3", "Ana Lima", ""), Linha("45", "Bruno Reis", "")})
         Aplicacao.RetornarSessao.CriarObjetoComunicacao().EnviarFuncionarios()
-        Dim novos = {"10", "20"}.Select(Function(id) New Funcionario With {.NumeroIdentificador = id, .ListaDigitais = New List(Of Digital) From {
-            New Digital With {.Dedo = 0, .Flag = 1, .Template = Text.Encoding.ASCII.GetBytes(Convert.ToBase64String(New Byte(19) {}))}}}).ToList()
+        Dim digitais = Function(dedos As Integer()) dedos.Select(Function(dedo) New Digital With {.Dedo = dedo, .Flag = 1, .Template = Text.Encoding.ASCII.GetBytes(Convert.ToBase64String(New Byte(19) {}))}).ToList()
+        Dim novos As New List(Of Funcionario) From {New Funcionario With {.NumeroIdentificador = "10", .ListaDigitais = digitais({0, 1})},
+                                                    New Funcionario With {.NumeroIdentificador = "20", .ListaDigitais = digitais({0})}}
 
         Assert.False(Aplicacao.RetornarSessao.CriarObjetoComunicacao().EnviarDigitais(novos).ErroComunicacao)
 
-        Dim digitais = File.ReadAllBytes(_usb & "template.fp10.1")
-        Assert.Equal({3, 4}, {BitConverter.ToUInt16(digitais, 2), BitConverter.ToUInt16(digitais, 26 + 2)}.Select(Function(p) CInt(p)))
+        Dim arquivo = File.ReadAllBytes(_usb & "template.fp10.1")
+        Assert.Equal({4, 4, 5}, {0, 26, 52}.Select(Function(inicio) CInt(BitConverter.ToUInt16(arquivo, inicio + 2))))
     End Sub
 
 End Class

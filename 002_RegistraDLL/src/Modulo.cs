@@ -40,7 +40,8 @@ namespace RegistraDLL
                 }
             }
             Thread.Sleep(0x3e8);
-            Interaction.Shell("regsvr32 /s \"" + target + "zkemkeeper.dll\"", AppWinStyle.MinimizedFocus, false, -1);
+            // Waits for the registration to end before the message below.
+            Interaction.Shell("regsvr32 /s \"" + target + "zkemkeeper.dll\"", AppWinStyle.MinimizedFocus, true, -1);
             // A first argument of "S" in any case suppresses the success message; other arguments
             // still show it.
             if (MyProject.Application.CommandLineArgs.Count <= 0 || Operators.CompareString(MyProject.Application.CommandLineArgs[0].ToUpper(), "S", false) != 0)

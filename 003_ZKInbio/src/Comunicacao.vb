@@ -304,6 +304,8 @@ Public Class Comunicacao
 
         Catch ex As Exception
             GravarErro(ex)
+            retorno.Erro = True
+            retorno.Mensagem = traducao.TraduzPalavra("Houve um erro inesperado") & " " & traducao.TraduzPalavra("na comunicação") & ": " & ex.Message
         Finally
             Me.Desconectar()
         End Try
@@ -442,6 +444,8 @@ Public Class Comunicacao
 
         Catch ex As Exception
             GravarErro(ex)
+            retorno.Erro = True
+            retorno.Mensagem = traducao.TraduzPalavra("Houve um erro inesperado") & " " & traducao.TraduzPalavra("na comunicação") & ": " & ex.Message
         Finally
             Me.Desconectar()
         End Try
@@ -632,9 +636,13 @@ Public Class Comunicacao
                     list_template.Add(sb_template.ToString)
                 Next
 
-                ' Users are created before their templates are sent. The Boolean result of this
-                ' call is not checked.
-                EnviarPessoas(listaPessoas)
+                ' Users are created before their templates are sent, and no template is sent when
+                ' that fails.
+                If Not EnviarPessoas(listaPessoas) Then
+                    retorno.Erro = True
+                    retorno.Mensagem = traducao.TraduzPalavra("Falha ao enviar pessoas")
+                    Return retorno
+                End If
 
                 Dim tamanhosDef As String = String.Join(vbCrLf, list_template)
                 ' All templates go to the device in one SetDeviceData call, one template per line.
@@ -668,7 +676,7 @@ Public Class Comunicacao
         Try
             For Each rowDigital As DataRow In tabelaListaDigitais.Rows
                 Dim templateCodigo As String = rowDigital("template_codigo").ToString
-                Dim dadosDigitalFiltrado As PessoasDigitais.DadosDigital = _listaDigitais.Find(Function(x) x.TemplateCodigo = templateCodigo)
+                Dim dadosDigitalFiltrado As PessoasDigitais.DadosDigital = _listaDigitais.FindLast(Function(x) x.TemplateCodigo = templateCodigo)
 
                 If Not String.IsNullOrEmpty(dadosDigitalFiltrado.TemplateCodigo) Then
                     digitais.ExcluirDigital(dadosDigitalFiltrado.TemplateCodigo)
@@ -737,7 +745,7 @@ Public Class Comunicacao
                 dadosDigital.TipoBiometria = TiposBiometrias.ZK
                 dadosDigital.pessoaId = id
                 ' _listaDigitais is only ever added to in this class. Repeated reads keep earlier
-                ' entries, and Find in ReceberDigitais returns the first match.
+                ' entries, and FindLast in ReceberDigitais returns the latest read.
                 _listaDigitais.Add(dadosDigital)
 
                 listaDigitais.IncluirLinha(pin, fid, "ZK-" & pin & "-" & fid & "-1", dadosDigital.Template, 9)
@@ -767,9 +775,8 @@ Public Class Comunicacao
                 Return retorno
             End If
 
-            ' The "*" argument is passed as the data for the delete call on the whole templatev10
-            ' table.
-            Dim codigoRetorno As Integer = DeleteDeviceData(m_handle, "templatev10", "*", "")
+            ' Empty data, with no condition, deletes the whole templatev10 table.
+            Dim codigoRetorno As Integer = DeleteDeviceData(m_handle, "templatev10", "", "")
 
             If codigoRetorno < 0 Then
                 retorno.Erro = True
@@ -977,8 +984,13 @@ Public Class Comunicacao
             ' Element 0 is skipped as a non-record line. The last element, which follows the final
             ' CR, is also skipped. The field positions used below depend on the column order the
             ' device returns for "*".
+            Dim nomesCampos As String() = linhas(0).Split(",")
+            Dim registrosLidos As New List(Of String)
             For i As Integer = 1 To linhas.Length - 2
                 Dim campos As String() = linhas(i).Split(",")
+                ' Each record read is named by all its fields, so the delete below removes it and
+                ' no record the device logs after this read.
+                registrosLidos.Add(String.Join(vbTab, nomesCampos.Select(Function(nome, j) nome & "=" & campos(j))))
                 Dim tipoAcesso As TipoAcessoOffline = VerificarTipoAcessoOffline(CInt(campos(4)))
 
                 Dim dadosOffLine As New stuDADOSOFFLINE
@@ -1004,10 +1016,10 @@ Public Class Comunicacao
                 Me.m_listaRegistrosOffline.Add(dadosOffLine)
             Next
 
-            ' The whole transaction table on the device is cleared after it has been read. From
-            ' this point those records exist only in m_listaRegistrosOffline and in the file
-            ' written by the caller. If the read above fails, this delete is never reached.
-            codigoRetorno = DeleteDeviceData(m_handle, "transaction", "", "")
+            ' The records read, denied and unused events included, are deleted from the device.
+            ' From this point the released ones exist only in m_listaRegistrosOffline and in the
+            ' file written by the caller. If the read above fails, this delete is never reached.
+            If registrosLidos.Count > 0 Then codigoRetorno = DeleteDeviceData(m_handle, "transaction", String.Join(vbCrLf, registrosLidos), "")
 
             If codigoRetorno < 0 Then
                 retorno.Erro = True

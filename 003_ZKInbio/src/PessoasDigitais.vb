@@ -426,7 +426,7 @@ Imports Secullum.DBA
     ''' -1 type also count as fingerprints.
     ''' </summary>
     Public Function ProximoDedoDisponivel(ByVal IDPessoa As Integer) As Integer
-        Using ds As DataTable = m_bancoDeDados.RetornaTabela("SELECT count(id) FROM funcionarios_digitais WHERE (tipo_biometria is null or tipo_biometria = -1 or tipo_biometria = " & CType(TiposBiometrias.ZK, Short).ToString() & ") and pessoa_id = " & CType(IDPessoa, String))
+        Using ds As DataTable = m_bancoDeDados.RetornaTabela("SELECT count(id) FROM funcionarios_digitais WHERE (tipo_biometria is null or tipo_biometria = -1 or tipo_biometria = " & CType(TiposBiometrias.ZK, Short).ToString() & ") and funcionario_id = " & CType(IDPessoa, String))
             If ds.Rows.Count <> 0 Then
                 Return CInt(ds.Rows(0).Item(0))
             Else
@@ -436,8 +436,9 @@ Imports Secullum.DBA
     End Function
 
     ''' <summary>
-    ''' template, dedo, template_qualidade and tipo_biometria are read without a DBNull check,
-    ''' so those columns must hold values or the casts throw.
+    ''' template, dedo and tipo_biometria are read without a DBNull check, so those columns must
+    ''' hold values or the casts throw. A NULL template_qualidade is read as Integer.MinValue, the
+    ''' "no quality" value that IncluirDigital and AlterarDigital store as NULL.
     ''' </summary>
     Private Sub CarregarDados(ByRef registro As DataRow, ByRef dadosDigital As DadosDigital)
         Dim imagensDigitais As New List(Of Bitmap)()
@@ -456,7 +457,7 @@ Imports Secullum.DBA
             dadosDigital.Template = CType(.Item("template"), Byte())
             dadosDigital.Dedo = CByte(.Item("dedo"))
 
-            dadosDigital.TemplateQualidade = CInt(.Item("template_qualidade"))
+            dadosDigital.TemplateQualidade = If(IsDBNull(.Item("template_qualidade")), Integer.MinValue, CInt(.Item("template_qualidade")))
             dadosDigital.TipoBiometria = CType(CShort(.Item("tipo_biometria")), TiposBiometrias)
 
             If (Not IsDBNull(.Item("inclusao_data"))) Then
@@ -583,6 +584,7 @@ Imports Secullum.DBA
                             bpm = New Bitmap(imagens(i))
 
                             bpm.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Png)
+                            bpm.Dispose()
 
                             Dim arrImage As Byte() = memoryStream.ToArray()
 

@@ -129,10 +129,11 @@ Public Class ScannerDigitais
         hamster.GetFingerImage(imagemBytes)
 
         '// Converte os bytes da imagem capturada em um bitmap
+        ' A Bitmap reads its source stream for as long as it lives, so the MemoryStream, which
+        ' holds no unmanaged resource, is left open for it.
         Dim imagemBitmap As Bitmap
-        Using memoryStream As New MemoryStream(CType(imagemBytes, Byte()))
-            imagemBitmap = New Bitmap(CType(memoryStream, Stream))
-        End Using
+        Dim memoryStream As New MemoryStream(CType(imagemBytes, Byte()))
+        imagemBitmap = New Bitmap(CType(memoryStream, Stream))
 
         Return imagemBitmap
 

@@ -192,7 +192,9 @@ Public Class frmCONFIGURACOES
 
     Private Sub Receber()
 
-        If Not ConsisteDados() Then Exit Sub
+        ' Runs on the worker thread, so the check that reads and focuses the controls runs on the
+        ' UI thread.
+        If Not CBool(Me.Invoke(New Func(Of Boolean)(AddressOf ConsisteDados))) Then Exit Sub
 
         Dim retornoComunicacao = m_comunicacao.RecebeConfiguracoes(m_dadosEquipamento)
 
@@ -208,7 +210,8 @@ Public Class frmCONFIGURACOES
 
     Private Sub Enviar()
 
-        Dim config As Comunicacao.DadosConfiguracoes = RetornaEstruturaConfig()
+        ' Runs on the worker thread, so the controls are read on the UI thread.
+        Dim config As Comunicacao.DadosConfiguracoes = Me.Invoke(New Func(Of Comunicacao.DadosConfiguracoes)(AddressOf RetornaEstruturaConfig))
         ' The edited settings are written into m_dadosEquipamento.Config because that object is
         ' what EnviaConfiguracoes receives.
         m_dadosEquipamento.Config = m_comunicacao.RetornaString(config)
@@ -216,8 +219,12 @@ Public Class frmCONFIGURACOES
         Dim retornoComunicacao = m_comunicacao.EnviaConfiguracoes(m_dadosEquipamento)
 
         If Not retornoComunicacao.Erro Then
-            ' The local save happens only after the device accepts the settings.
-            Me.Invoke(New MethodInvoker(Sub() m_bancoDeDados.SalvarDados(m_dadosEquipamento)))
+            ' The local save happens only after the device accepts the settings, and only then
+            ' do the edits stop counting as unsent.
+            Me.Invoke(New MethodInvoker(Sub()
+                                            m_bancoDeDados.SalvarDados(m_dadosEquipamento)
+                                            m_alterouDados = False
+                                        End Sub))
 
             MsgBox(traducao.TraduzPalavra("Configurações enviadas com êxito", False, False), MsgBoxStyle.Information)
         Else
@@ -321,7 +328,6 @@ Public Class frmCONFIGURACOES
             System.Threading.Thread.Sleep(50)
         End While
         HabilitarBotoes(True)
-        m_alterouDados = False
     End Sub
 
     Private Sub lnkLISTAR_STATUS_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLISTAR_STATUS.LinkClicked
@@ -336,7 +342,6 @@ Public Class frmCONFIGURACOES
             System.Threading.Thread.Sleep(50)
         End While
         HabilitarBotoes(True)
-        m_alterouDados = False
     End Sub
 
     Private Sub lstPORTAS_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstPORTAS.SelectedIndexChanged

@@ -56,7 +56,7 @@ Public Class frmENVIAR
 
       ' Sleeping and pumping messages keeps the form responsive, so a Cancel click can set
       ' m_cancelou and end this wait. Cancelling only stops the wait; the worker thread is not
-      ' stopped here.
+      ' stopped here, and the next send's worker waits for it.
       While threadInfo.IsAlive AndAlso Not m_cancelou
          Thread.Sleep(50)
          Application.DoEvents()
@@ -128,14 +128,20 @@ Public Class frmENVIAR
 
    Private Sub EnviarDataHora()
 
-      ' Runs on the worker thread; the UI thread reads m_retorno only after this thread ends.
-      m_retorno = m_comunicacao.EnviarDataHora(m_dadosEquipamento)
+      ' Runs on the worker thread; the UI thread reads m_retorno only after this thread ends. A
+      ' cancelled send may still be running, so the lock makes this one wait for it: one send at
+      ' a time uses m_comunicacao, and the last to end leaves its result in m_retorno.
+      SyncLock m_comunicacao
+         m_retorno = m_comunicacao.EnviarDataHora(m_dadosEquipamento)
+      End SyncLock
 
    End Sub
 
    Private Sub EnviarFuncionarios()
 
-      m_retorno = m_comunicacao.EnviarFuncionarios(m_dadosEquipamento)
+      SyncLock m_comunicacao
+         m_retorno = m_comunicacao.EnviarFuncionarios(m_dadosEquipamento)
+      End SyncLock
 
    End Sub
 

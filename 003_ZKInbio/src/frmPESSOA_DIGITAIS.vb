@@ -357,6 +357,8 @@ Public Class frmPESSOA_DIGITAIS
             ' An ID of 0 means the record was never changed.
             If dadosBiometria.AlteracaousuarioId <> 0 Then
                 txtALTERADO.Text = pessoasDigitais.RetornarNomeUsuario(dadosBiometria.AlteracaousuarioId) & " - " & dadosBiometria.AlteracaoData.ToString("dd/MM/yyyy HH:mm:ss")
+            Else
+                txtALTERADO.Text = ""
             End If
 
             pnlUSUARIOS.Visible = True
@@ -444,7 +446,11 @@ Public Class frmPESSOA_DIGITAIS
         If m_listaDeDigitais.Count = 0 Then
             LimparDigitais()
         Else
-            ListarDigitais()
+            ' The captures left are added again, so the best template is chosen among them and
+            ' capturing is allowed again below the limit.
+            Dim capturasRestantes As New List(Of TemplateScanner)(m_listaDeDigitais)
+            LimparDigitais()
+            capturasRestantes.ForEach(AddressOf AdicionarDigital)
         End If
     End Sub
 
@@ -498,9 +504,9 @@ Public Class frmPESSOA_DIGITAIS
         Dim codigo As String
         Dim dedo As Byte
 
-        ' When editing, the stored template is read again and added to the capture list before
-        ' validation.
-        If CInt(pnlDIGITAL.Tag) > 0 Then
+        ' When editing a record that shows no images or captures, the stored template is read again
+        ' and added to the capture list once, before validation.
+        If CInt(pnlDIGITAL.Tag) > 0 AndAlso m_listaDeDigitais.Count = 0 Then
             scannerTemplate = New TemplateScanner
             tabelaBiometrias = m_bancoDedados.RetornaTabela("select template from funcionarios_digitais where id = " + pnlDIGITAL.Tag.ToString)
 

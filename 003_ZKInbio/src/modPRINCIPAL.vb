@@ -163,8 +163,9 @@ Module modPRINCIPAL
         c.Text = traducao.TraduzPalavra(c.Text, PrimeiraLetraMaiuscula)
 
         If TypeOf c Is MenuStrip Then
-            For Each Menu As ToolStripMenuItem In CType(c, MenuStrip).Items
-                TraduzMenu(Menu)
+            ' Separators and other non-menu items are skipped, as in TraduzMenu.
+            For Each Menu As ToolStripItem In CType(c, MenuStrip).Items
+                If TypeOf Menu Is ToolStripMenuItem Then TraduzMenu(Menu)
             Next
         End If
 

@@ -92,6 +92,20 @@ Public Class BancoDeDadosTests
     End Sub
 
     <Fact>
+    Public Sub PessoasDigitais_ContaOsDedosZkELeAQualidadeNula()
+        Dim digitais As New PessoasDigitais
+        Assert.Equal(1, digitais.ProximoDedoDisponivel(1))
+
+        ' Integer.MinValue, "no quality", is stored as NULL and read back as it was.
+        Dim semQualidade = Digital(2, 4, "ZK-5-4")
+        semQualidade.TemplateQualidade = Integer.MinValue
+        digitais.IncluirDigital(semQualidade)
+        Dim lida As New PessoasDigitais.DadosDigital
+        Assert.True(digitais.LocalizarDigital(semQualidade.Id, lida))
+        Assert.Equal(Integer.MinValue, lida.TemplateQualidade)
+    End Sub
+
+    <Fact>
     Public Sub TelaDeDigitais_ListaAsZkDosVisiveisEApagaAsSelecionadas()
         modPRINCIPAL.usuarioId = 3
         Using tela As New frmMANUTENCAO_BIOMETRIA

@@ -149,4 +149,20 @@ Public Class PainelTests
         Assert.DoesNotContain(Estado(), Function(l) l.StartsWith("templatev10"))
     End Sub
 
+    <Fact>
+    Public Sub ReceberDigitais_GuardaATemplateLidaPorUltimo()
+        CadastrarFuncionario()
+        modPRINCIPAL.usuarioId = 3
+        File.AppendAllLines(PAINEL, {"templatev10" & vbTab & "Size=8" & vbTab & "Pin=123" & vbTab & "FingerID=6" & vbTab & "Valid=1" & vbTab & "Template=ANTIGA"})
+        _comunicacao.ReceberListaDigitais(_dados, New DataTableListaDigitais)
+
+        ' The finger is enrolled again on the panel, and the list is read again.
+        File.WriteAllLines(PAINEL, Estado().Select(Function(l) l.Replace("Template=ANTIGA", "Template=NOVA")))
+        Dim lista As New DataTableListaDigitais
+        _comunicacao.ReceberListaDigitais(_dados, lista)
+        Assert.False(_comunicacao.ReceberDigitais(_dados, lista).Erro)
+
+        Assert.Equal({"NOVA"}, _ambiente.Consultar("select template from funcionarios_digitais").Rows.Cast(Of DataRow).Select(Function(r) Text.Encoding.ASCII.GetString(CType(r(0), Byte()))))
+    End Sub
+
 End Class

@@ -71,6 +71,8 @@ Public Class ScannerTests
             Assert.Equal("ZK-123-0", tela.txtCODIGO.Text)
             Assert.StartsWith("Supervisor - ", tela.txtINCLUIDO.Text)
             tela.btnDIG_OK.PerformClick()
+            ' Saving the edit adds no capture: the thumbnails are still the two captures'.
+            Assert.Equal(8, tela.pnlDIG_CAPS.Controls.Count)
             Assert.Equal("3", CStr(_ambiente.Consultar("select alteracao_usu_id from funcionarios_digitais").Rows(0)(0)))
 
             tela.btnEXCLUIR.PerformClick()
@@ -78,6 +80,30 @@ Public Class ScannerTests
             tela.btnEXC_OK.PerformClick()
             Assert.Equal(0, _ambiente.Consultar("select id from funcionarios_digitais").Rows.Count)
             Assert.Empty(Directory.GetFiles(_ambiente.Arquivo("imagens")))
+            tela.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApagarUltima_EscolheAMelhorDasQueFicamELiberaOLimite()
+        Using respostas As New Mensagens, tela As New frmPESSOA_DIGITAIS
+            tela.Show()
+            Application.DoEvents()
+            tela.btnINCLUIR.PerformClick()
+            Dedo(Aneis(0.53))
+            For i = 1 To 9
+                tela.cmdCAPTURAR.PerformClick()
+            Next
+            ' The tenth capture, the best one, reaches the limit and is deleted.
+            Dedo(Aneis(0.6))
+            tela.cmdCAPTURAR.PerformClick()
+            Assert.False(tela.cmdCAPTURAR.Enabled)
+            tela.btnAPAGAR_ULTIMA.PerformClick()
+
+            Assert.True(tela.cmdCAPTURAR.Enabled)
+            tela.cmdCAP_OK.PerformClick()
+            Assert.Equal(tela.pnlDIG_CAPS.Controls(3).Text, tela.txtQUALIDADE.Text)
+            tela.btnDIG_FECHAR.PerformClick()
             tela.Close()
         End Using
     End Sub

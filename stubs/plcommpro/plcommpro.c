@@ -79,8 +79,9 @@ static const char *registro(const char *linha, const char *tabela) {
     return (!strncmp(linha, tabela, n) && linha[n] == '\t') ? linha + n + 1 : NULL;
 }
 
-/* Whether the record meets each condition "name=value" (tab-separated) of the filter; with
- * fields given, only those conditions count. */
+/* Whether the record meets each condition "name=value" (tab-separated) of the filter, a field
+ * the record lacks being empty, as GetDeviceData gives it; with fields given, only those
+ * conditions count. */
 static int atende(const char *campos, const char *filtro, const char *so_campos) {
     char copia[16384], valor[16384], nome[256];
     strncpy(copia, filtro, sizeof copia - 1); copia[sizeof copia - 1] = 0;
@@ -93,7 +94,8 @@ static int atende(const char *campos, const char *filtro, const char *so_campos)
             char procura[260]; snprintf(procura, sizeof procura, ",%s,", nome);
             if (!strstr(lista, procura)) continue;
         }
-        if (!valor_item(campos, '\t', nome, valor, sizeof valor) || strcmp(valor, igual + 1)) return 0;
+        if (!valor_item(campos, '\t', nome, valor, sizeof valor)) valor[0] = 0;
+        if (strcmp(valor, igual + 1)) return 0;
     }
     return 1;
 }
@@ -235,13 +237,14 @@ int SetDeviceData(void *handle, char *tabela, char *dados, char *opcoes) {
 }
 
 /* Deletes the records that meet any of the filter rows (CRLF-separated); the key fields decide
- * when the row names them. An empty filter, or "*", deletes the whole table. */
+ * when the row names them. A row with no condition "name=value" matches nothing; an empty
+ * filter deletes the whole table. */
 int DeleteDeviceData(void *handle, char *tabela, char *dados, char *opcoes) {
     const char *arquivo = arquivo_de(handle);
     if (!arquivo) return -2;
     ler(arquivo);
     const char *chave = chave_tabela(tabela);
-    int tudo = !*dados || !strcmp(dados, "*");
+    int tudo = !*dados;
     for (int i = 0; i < e.total; i++) {
         const char *atual = registro(e.linhas[i], tabela);
         if (!atual) continue;
@@ -249,7 +252,7 @@ int DeleteDeviceData(void *handle, char *tabela, char *dados, char *opcoes) {
         char *copia = strdup(dados), *resto = copia, *linha;
         while (!apagar && (linha = strsep(&resto, "\n"))) {
             linha[strcspn(linha, "\r")] = 0;
-            if (*linha) apagar = atende(atual, linha, *chave && tem_chave(linha, chave) ? chave : NULL);
+            if (strchr(linha, '=')) apagar = atende(atual, linha, *chave && tem_chave(linha, chave) ? chave : NULL);
         }
         free(copia);
         if (apagar) { free(e.linhas[i]); e.linhas[i] = NULL; }

@@ -23,7 +23,8 @@ Namespace My
                 End If
 
                 ' With no arguments the array is empty, so reading argumentos(0) or argumentos(1)
-                ' throws IndexOutOfRangeException, which the Catch below reports.
+                ' throws IndexOutOfRangeException, which the Catch below reports, as it does a
+                ' code that is not a number or an unknown command.
                 Dim argumentos(My.Application.CommandLineArgs.Count - 1) As String
                 My.Application.CommandLineArgs.CopyTo(argumentos, 0)
 
@@ -39,6 +40,8 @@ Namespace My
                         frmInicial = My.Forms.frmRECEBER
                     Case "dig"
                         frmInicial = My.Forms.frmDIGITAIS
+                    Case Else
+                        Throw New ArgumentException(argumentos(1))
                 End Select
 
                 ' Switches start at index 2, may come in any order and are case-insensitive.
@@ -55,7 +58,7 @@ Namespace My
                             Aplicacao.RetornarSessao.EhLinhaZk = True
                     End Select
                 Next
-            Catch ex As IndexOutOfRangeException
+            Catch ex As Exception When TypeOf ex Is IndexOutOfRangeException OrElse TypeOf ex Is InvalidCastException OrElse TypeOf ex Is ArgumentException
                 Aplicacao.RetornarSessao.ExibirMensagem("Falha na inicialização do aplicativo. Verifique se os parâmetros informados estão corretos.", MsgBoxStyle.Critical)
                 Aplicacao.GravarErro(ex)
                 End
