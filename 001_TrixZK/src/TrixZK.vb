@@ -1,5 +1,4 @@
 Imports Secullum.ControlsNet
-Imports Microsoft.VisualBasic.CompilerServices
 Imports Secullum.Traducao
 
 Public Class TrixZK
@@ -236,7 +235,7 @@ FalhaAoEnviarConfig:
         Dim valorAlarmeSensor As String = String.Empty
         Dim numeroErros As String = String.Empty
         Dim valorRele As String = String.Empty
-        Dim comprimentoMaximoSenha As Byte
+        Dim larguraPin As Byte
         Dim resposta As RespostaOffline = Conectar()
         If resposta.ErroComunicacao = True Then
             Return resposta
@@ -274,7 +273,7 @@ FalhaAoEnviarConfig:
 
             ' The device PIN width becomes TamanhoNumeroId, the id length that EnviarFuncionarios
             ' checks.
-            comprimentoMaximoSenha = CByte(_dllTrixZk.PINWidth)
+            larguraPin = CByte(_dllTrixZk.PINWidth)
         Catch ex As Exception
             GravarErro(ex)
 
@@ -292,7 +291,7 @@ FalhaAoEnviarConfig:
         AlarmeSensor = CInt(valorAlarmeSensor)
         NumeroErrosAlarme = CInt(numeroErros)
         Rele = CInt(valorRele)
-        TamanhoNumeroId = comprimentoMaximoSenha
+        TamanhoNumeroId = larguraPin
 
         Desconectar()
 
@@ -685,7 +684,7 @@ FalhaAoReceberConfig:
     Public Function EnviarDigitais(listaFuncionarios As List(Of Funcionario)) As RespostaOffline
         Dim res As New RespostaOffline
         Dim templateBinarioCp1252 As String
-        Dim numeroDedo As Integer
+        Dim flag As Integer
 
         Try
             If TipoDeComunicacao = TipoComunicacao.ArquivosUsb Then
@@ -731,10 +730,10 @@ FalhaAoReceberConfig:
 
                         ' Field 3 of TemplateCodigo is the flag stored by ReceberDigitais, and it
                         ' is sent as the flag argument. The finger index comes from dedo.Dedo.
-                        numeroDedo = CInt(dedo.TemplateCodigo.Split("-"c)(3))
+                        flag = CInt(dedo.TemplateCodigo.Split("-"c)(3))
                         templateBinarioCp1252 = System.Text.Encoding.GetEncoding(1252).GetString(dedo.Template)
 
-                        If _dllTrixZk.SetUserTmpExStr(CodigoEquipamento, funcionarioAtual.NumeroIdentificador, dedo.Dedo, numeroDedo, templateBinarioCp1252) = False Then
+                        If _dllTrixZk.SetUserTmpExStr(CodigoEquipamento, funcionarioAtual.NumeroIdentificador, dedo.Dedo, flag, templateBinarioCp1252) = False Then
                             res.ErroComunicacao = True
                             res.MensagemErro = Traducao._traducao.TraduzPalavra("Falha ao enviar biometrias")
 
@@ -1173,13 +1172,13 @@ FalhaAoReceberConfig:
     End Function
 
     ''' <summary>
-    ''' The parameter shadows the property. Conectar passes the property ByRef, so VB copies the
-    ''' result back into it. If GetPlatform fails, EhPlataformaTFT keeps its earlier value.
+    ''' Conectar passes the property ByRef, so VB copies the result back into it. If GetPlatform
+    ''' fails, EhPlataformaTFT keeps its earlier value.
     ''' </summary>
-    Private Function VerificarPlataformaTFT(ByRef EhPlataformaTFT As Boolean) As Boolean
+    Private Function VerificarPlataformaTFT(ByRef ehTft As Boolean) As Boolean
         Dim plataforma = ""
         If _dllTrixZk.GetPlatform(CodigoEquipamento, plataforma) Then
-            EhPlataformaTFT = plataforma.Contains("TFT")
+            ehTft = plataforma.Contains("TFT")
             Return True
         End If
         Return False
