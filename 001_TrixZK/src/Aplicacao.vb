@@ -113,11 +113,10 @@ Public Class Aplicacao
     End Sub
 
     ''' <summary>
-    ''' Equivalent to DataHoraAutomatico Or FuncionariosAutomatico Or BatidasAutomatico: any
-    ''' automatic task counts as unattended.
+    ''' Any automatic task counts as unattended.
     ''' </summary>
     Public Function ExecutandoViaGerenciadorDeTarefas() As Boolean
-        Return Not (Not Me.DataHoraAutomatico AndAlso Not Me.FuncionariosAutomatico) OrElse Me.BatidasAutomatico
+        Return Me.DataHoraAutomatico OrElse Me.FuncionariosAutomatico OrElse Me.BatidasAutomatico
     End Function
 
     ''' <summary>
@@ -166,7 +165,7 @@ Public Class Aplicacao
         Dim valorHeight = controlePai.Height
 
         ' Caso o tipo do controle pai seja Form, deve diminuir 34 pixels
-        If controlePai.[GetType]().BaseType Is GetType(Form) Then
+        If controlePai.GetType().BaseType Is GetType(Form) Then
             valorHeight -= 34
         End If
 
