@@ -160,7 +160,7 @@ Public Class TrixZKUsb
 
                 ' The record length includes the CR LF. For example, with a record start of 0
                 ' and CR at 30, the length is 32.
-                Dim tamanhoRegistroMarcacao As Integer = index + 1 + 1 - posicaoBytes
+                Dim tamanhoRegistroMarcacao As Integer = index + 2 - posicaoBytes
                 Dim marcacaoBytes(tamanhoRegistroMarcacao - 1) As Byte
                 Dim posicaoFim As Integer = 0
                 Array.Copy(arquivoBytes, posicaoBytes, marcacaoBytes, 0, tamanhoRegistroMarcacao)
@@ -339,7 +339,7 @@ Public Class TrixZKUsb
         ' Verifica se o arquivo existe
         If Not System.IO.File.Exists(arquivoDigitais) Then
             resposta.ErroComunicacao = True
-            resposta.MensagemErro = Traducao._traducao.TraduzPalavra("Arquivo", False, False) & " " & "template.fp10.1" & " " & Traducao._traducao.TraduzPalavra("não encontrado", False, False)
+            resposta.MensagemErro = Traducao._traducao.TraduzPalavra("Arquivo", False, False) & " " & NOME_ARQUIVO_DIGITAIS & " " & Traducao._traducao.TraduzPalavra("não encontrado", False, False)
             Return resposta
         End If
 
@@ -373,7 +373,7 @@ Public Class TrixZKUsb
 
             ' The record length is little-endian in bytes 0 and 1. For example, bytes 06 02
             ' give 6 + 2 * 256 = 518, which is a 512-byte template plus the header.
-            Dim tamanhoDadosDigital As Integer = CType(arquivoBytes(index) + (arquivoBytes(index + 1) * 256), Integer)
+            Dim tamanhoDadosDigital As Integer = arquivoBytes(index) + arquivoBytes(index + 1) * 256
 
             ' A length under the header size, or one that runs past the end of the file, stops
             ' the whole read. This also catches a truncated last record.
@@ -384,7 +384,7 @@ Public Class TrixZKUsb
             End If
 
             Dim templateColetado(tamanhoDadosDigital - 1) As Byte
-            Dim templateFormatado(tamanhoDadosDigital - 6 - 1) As Byte
+            Dim templateFormatado(tamanhoDadosDigital - TAMANHO_BYTES_CABECALHO_TEMPLATE - 1) As Byte
             Array.Copy(arquivoBytes, posicaoInicioTemplate, templateColetado, 0, tamanhoDadosDigital)
             Array.Copy(templateColetado, TAMANHO_BYTES_CABECALHO_TEMPLATE, templateFormatado, 0, templateColetado.Length - TAMANHO_BYTES_CABECALHO_TEMPLATE)
 
@@ -404,11 +404,11 @@ Public Class TrixZKUsb
             End If
 
             Dim digital As New Digital
-            digital.Dedo = CType(templateColetado(4), Integer)
-            digital.Flag = CType(templateColetado(5), Integer)
+            digital.Dedo = templateColetado(4)
+            digital.Flag = templateColetado(5)
             ' The template is kept as Base64 text in Windows-1252 bytes. GravarDigitais
             ' reverses this when writing.
-            digital.Template = System.Text.Encoding.GetEncoding(1252).GetBytes(Convert.ToBase64String(templateFormatado).Replace("-", ""))
+            digital.Template = System.Text.Encoding.GetEncoding(1252).GetBytes(Convert.ToBase64String(templateFormatado))
 
             ' The finger number becomes a letter: 0 gives "A" and 9 gives "J".
             digitais.IncluirLinha(funcionario.NumeroIdentificador, Chr(65 + digital.Dedo), "TrixZK-" & funcionario.NumeroIdentificador & "-" & digital.Dedo & "-" & digital.Flag, digital.Template)
@@ -455,7 +455,7 @@ Public Class TrixZKUsb
                     End If
 
                     Dim templateOriginal() As Byte = System.Convert.FromBase64String(System.Text.Encoding.GetEncoding(1252).GetString(digital.Template))
-                    Dim tamanhoDadosTemplate As Integer = templateOriginal.Length + 6
+                    Dim tamanhoDadosTemplate As Integer = templateOriginal.Length + TAMANHO_BYTES_CABECALHO_TEMPLATE
                     Dim templateFormatado() As Byte = ObterTemplate(templateOriginal)
                     Dim arquivoTemplate(tamanhoDadosTemplate - 1) As Byte
 
@@ -546,8 +546,7 @@ Public Class TrixZKUsb
             Dim horarios(7) As Byte
             Dim numeroIdentificador(23) As Byte
 
-            Dim serializavel As New Serializacao.UsuarioUsbSerializavel
-            serializavel = Serializacao.Desserializar(dadosUsuario, serializavel.GetType)
+            Dim serializavel As Serializacao.UsuarioUsbSerializavel = Serializacao.Desserializar(dadosUsuario, GetType(Serializacao.UsuarioUsbSerializavel))
 
             Dim funcionario As New Funcionario
             funcionario.Pin = serializavel.Pin.ToString
@@ -601,7 +600,7 @@ Public Class TrixZKUsb
 
     Private Sub PreencherCabecalhoArquivoTemplate(ByRef arquivoTemplate() As Byte, ByVal digital As Digital, ByVal numeroIdentificador As String)
 
-        ' Grava o cabeçalho do arquivo dentro da lista de candidatos, que serve para manipulação dos bytes internamente.
+        ' Grava o cabeçalho no início do registro do template.
         Dim cabecalho As New Serializacao.TemplateUsbSerializavel
         ' The stored length is the whole record, header included, matching the check in
         ' LerDigitais. Convert.ToUInt16 throws above 65535.
@@ -610,15 +609,15 @@ Public Class TrixZKUsb
         cabecalho.Flag = Convert.ToByte(digital.Flag)
         cabecalho.Pin = BuscarFuncionarioPin(numeroIdentificador)
 
-        ' Copia o cabeçalho na lista de candidatos como array.
-        Array.Copy(Serializacao.Serializar(cabecalho), arquivoTemplate, 6)
+        ' Copia o cabeçalho no registro como array.
+        Array.Copy(Serializacao.Serializar(cabecalho), arquivoTemplate, TAMANHO_BYTES_CABECALHO_TEMPLATE)
 
     End Sub
 
     Private Sub PreencherArquivoTemplate(ByRef arquivoTemplate() As Byte, ByVal template() As Byte)
 
-        ' Copia o template na lista de candidatos como array.
-        Array.Copy(template, 0, arquivoTemplate, 6, template.Length)
+        ' Copia o template no registro, após o cabeçalho.
+        Array.Copy(template, 0, arquivoTemplate, TAMANHO_BYTES_CABECALHO_TEMPLATE, template.Length)
 
     End Sub
 
@@ -647,9 +646,9 @@ Public Class TrixZKUsb
 
     End Function
 
-    Private Function ObterTemplate(ByVal dadosBase64() As Byte) As Byte()
+    Private Function ObterTemplate(ByVal dadosTemplate() As Byte) As Byte()
 
-        Dim templateHex As String = BitConverter.ToString(dadosBase64).Replace("-", "")
+        Dim templateHex As String = BitConverter.ToString(dadosTemplate).Replace("-", "")
         ' Drops the last 20 hex digits, which is 10 bytes of the decoded template. For a
         ' 1000-byte input, 1980 digits remain, and they fill the first 990 bytes of a 991-byte
         ' array.
