@@ -320,7 +320,7 @@ Public Class frmDIGITAIS
     Private Sub EnviarDigitaisEquipamento()
         Dim numeroIdentificador As String
         Dim listaFuncionario As New List(Of Funcionario)
-        Dim listaFuncionariosComNumId As New List(Of String)
+        Dim listaFuncionariosSemNumId As New List(Of String)
 
         For Each rowDgv As DataGridViewRow In dgvLOCAIS.SelectedRows
             numeroIdentificador = rowDgv.Cells("n_identificador").Value.ToString
@@ -330,9 +330,9 @@ Public Class frmDIGITAIS
             If numeroIdentificador = String.Empty Then
                 ' An employee has one row per finger, so without this check the same name would be
                 ' reported several times.
-                If listaFuncionariosComNumId.Contains(nome) = False Then
+                If listaFuncionariosSemNumId.Contains(nome) = False Then
                     'Incluindo na lista de funcionários que estão sem número identificador
-                    listaFuncionariosComNumId.Add(nome)
+                    listaFuncionariosSemNumId.Add(nome)
                 End If
                 Continue For
             End If
@@ -367,21 +367,21 @@ Public Class frmDIGITAIS
         Next
 
         'Exibe o aviso caso tenha ao menos um funcionário sem o número identificador
-        If listaFuncionariosComNumId.Count > 0 Then
+        If listaFuncionariosSemNumId.Count > 0 Then
             Dim sb As New Text.StringBuilder
 
             ' The list is sorted before it is cut, so the message shows the first ten names in
             ' order. With 13 names, RemoveRange(10, 3) keeps ten and "Entre outros" is added.
-            listaFuncionariosComNumId.Sort()
+            listaFuncionariosSemNumId.Sort()
             Dim maisDeDez As Boolean = False
 
-            If listaFuncionariosComNumId.Count > 10 Then
-                listaFuncionariosComNumId.RemoveRange(10, listaFuncionariosComNumId.Count - 10)
+            If listaFuncionariosSemNumId.Count > 10 Then
+                listaFuncionariosSemNumId.RemoveRange(10, listaFuncionariosSemNumId.Count - 10)
                 maisDeDez = True
             End If
 
             sb.AppendLine(Traducao._traducao.TraduzPalavra("O(s) seguinte(s) funcionário(s) não pode(m) ser enviado(s) pois possue(m) o Nº Identificador vazio", False, False) & ": ")
-            For Each nome As String In listaFuncionariosComNumId
+            For Each nome As String In listaFuncionariosSemNumId
                 sb.AppendLine(nome)
             Next
 
@@ -490,7 +490,7 @@ Public Class frmDIGITAIS
     Public Sub SalvarDigitaisArquivoUsb()
         Dim numeroIdentificador As String
         Dim listaFuncionario As New List(Of Funcionario)
-        Dim listaFuncionariosComNumId As New List(Of String)
+        Dim listaFuncionariosSemNumId As New List(Of String)
 
         For Each rowDgv As DataGridViewRow In dgvEQUIP.Rows
             numeroIdentificador = rowDgv.Cells("n_identificador").Value.ToString
@@ -499,9 +499,9 @@ Public Class frmDIGITAIS
             'Se o número identificador for vazio, não pode enviar as digitais
             If numeroIdentificador = String.Empty Then
                 'Ignorando os funcionários sem número identificador
-                If listaFuncionariosComNumId.Contains(nome) = False Then
+                If listaFuncionariosSemNumId.Contains(nome) = False Then
                     'Incluindo na lista de funcionários que estão sem número identificador
-                    listaFuncionariosComNumId.Add(nome)
+                    listaFuncionariosSemNumId.Add(nome)
                 End If
                 Continue For
             End If
@@ -531,19 +531,19 @@ Public Class frmDIGITAIS
         Next
 
         'Exibe o aviso caso tenha ao menos um funcionário sem o número identificador
-        If listaFuncionariosComNumId.Count > 0 Then
+        If listaFuncionariosSemNumId.Count > 0 Then
             Dim sb As New Text.StringBuilder
 
-            listaFuncionariosComNumId.Sort()
+            listaFuncionariosSemNumId.Sort()
             Dim maisDeDez As Boolean = False
 
-            If listaFuncionariosComNumId.Count > 10 Then
-                listaFuncionariosComNumId.RemoveRange(10, listaFuncionariosComNumId.Count - 10)
+            If listaFuncionariosSemNumId.Count > 10 Then
+                listaFuncionariosSemNumId.RemoveRange(10, listaFuncionariosSemNumId.Count - 10)
                 maisDeDez = True
             End If
 
             sb.AppendLine(Traducao._traducao.TraduzPalavra("O(s) seguinte(s) funcionário(s) não pode(m) ser enviado(s) pois possue(m) o Nº Identificador vazio", False, False) & ": ")
-            For Each nome As String In listaFuncionariosComNumId
+            For Each nome As String In listaFuncionariosSemNumId
                 sb.AppendLine(nome)
             Next
 
