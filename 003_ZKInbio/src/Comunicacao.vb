@@ -74,7 +74,7 @@ Public Class Comunicacao
 
 #Region " Assinaturas API "
 
-    Private Declare Function Connect Lib "plcommpro.dll" Alias "Connect" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef paramaters As String) As IntPtr
+    Private Declare Function Connect Lib "plcommpro.dll" Alias "Connect" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef parametros As String) As IntPtr
     Private Declare Sub Disconnect Lib "plcommpro.dll" (ByVal handle As IntPtr)
     Private Declare Function SetDeviceParam Lib "plcommpro.dll" (ByVal handle As IntPtr, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef itemValues As String) As Integer
     Private Declare Function GetDeviceParam Lib "plcommpro.dll" (ByVal handle As IntPtr, ByVal buffer As Byte(), ByVal bufferSize As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef items As String) As Integer
@@ -471,7 +471,7 @@ Public Class Comunicacao
 
             ' Sends the local time of this machine, packed by DataParaInteiro.
             Dim comando As String = String.Format("DateTime={0}", DataParaInteiro(Now))
-            Dim codigo As Integer = Me.SetDeviceParam(Me.m_handle, comando)
+            Dim codigo As Integer = SetDeviceParam(Me.m_handle, comando)
 
             If codigo < 0 Then
                 retorno.Erro = True
@@ -618,7 +618,7 @@ Public Class Comunicacao
                     ' parts are skipped. This matches the "ZK-pin-fid-1" form built in
                     ' ReceberListaDigitais.
                     If codigoArr.Length < 3 Then Continue For
-                    Dim dedo As String = codigoArr(2).ToString
+                    Dim dedo As String = codigoArr(2)
 
                     Dim pessoa As New Pessoa
                     pessoa.Codigo = dadosDigital.Rows(0)("n_identificador").ToString
@@ -644,9 +644,9 @@ Public Class Comunicacao
                     Return retorno
                 End If
 
-                Dim tamanhosDef As String = String.Join(vbCrLf, list_template)
+                Dim templates As String = String.Join(vbCrLf, list_template)
                 ' All templates go to the device in one SetDeviceData call, one template per line.
-                Dim codigo As Integer = SetDeviceData(Me.m_handle, "templatev10", tamanhosDef.ToString, "")
+                Dim codigo As Integer = SetDeviceData(Me.m_handle, "templatev10", templates, "")
 
                 If codigo < 0 Then
                     retorno.Erro = True
@@ -729,18 +729,17 @@ Public Class Comunicacao
             For i As Integer = 1 To linhas.Length - 2
                 Dim campos As String() = linhas(i).Split(",")
                 ' Pin, finger and template are read from fields 2, 3 and 5 of each template row.
-                Dim pin = campos(2).ToString
-                Dim fid As String = campos(3).ToString
-                Dim template As String = campos(5).ToString
+                Dim pin = campos(2)
+                Dim fid As String = campos(3)
+                Dim template As String = campos(5)
                 Dim id As Integer = Me.BuscarPessoaId(pin)
 
-                Dim dadosDigital As PessoasDigitais.DadosDigital
-                dadosDigital = New PessoasDigitais.DadosDigital
+                Dim dadosDigital As New PessoasDigitais.DadosDigital
                 dadosDigital.MatriculaDigital = pin
                 ' This code form is split again by ApagarDigitais and EnviarDigitais, with the pin
                 ' at index 1 and the finger at index 2.
                 dadosDigital.TemplateCodigo = "ZK-" & pin & "-" & fid & "-1"
-                dadosDigital.Template = System.Text.Encoding.ASCII.GetBytes(template).ToArray
+                dadosDigital.Template = System.Text.Encoding.ASCII.GetBytes(template)
                 dadosDigital.Dedo = CInt(fid)
                 dadosDigital.TipoBiometria = TiposBiometrias.ZK
                 dadosDigital.pessoaId = id
@@ -748,7 +747,7 @@ Public Class Comunicacao
                 ' entries, and FindLast in ReceberDigitais returns the latest read.
                 _listaDigitais.Add(dadosDigital)
 
-                listaDigitais.IncluirLinha(pin, fid, "ZK-" & pin & "-" & fid & "-1", dadosDigital.Template, 9)
+                listaDigitais.IncluirLinha(pin, fid, dadosDigital.TemplateCodigo, dadosDigital.Template, TiposBiometrias.ZK)
             Next
 
         Catch ex As Exception
@@ -817,8 +816,8 @@ Public Class Comunicacao
 
                 If itens.Length < 3 Then Continue For
 
-                pin = itens(1).ToString
-                fid = itens(2).ToString
+                pin = itens(1)
+                fid = itens(2)
 
                 ' The filter conditions are tab-separated. For example "ZK-123-6-1" deletes
                 ' Pin=123 with FingerID=6. The loop stops at the first failure, and the deletions
@@ -872,7 +871,7 @@ Public Class Comunicacao
 
     Public Sub Desconectar()
         Try
-            Me.Disconnect(m_handle)
+            Disconnect(m_handle)
         Catch ex As Exception
             GravarErro(ex)
         End Try
@@ -903,9 +902,9 @@ Public Class Comunicacao
     Private Function Conectar(ByVal ip As String) As Boolean
         ' Port and key come from m_dadosConfiguracoes, so it must be loaded before connecting; the
         ' ip argument only supplies the address. The timeout is 5000 ms.
-        Dim paramaters As String = String.Format("protocol=TCP,ipaddress={0},port={1},timeout=5000,passwd={2}", ip, m_dadosConfiguracoes.PortaTcp, m_dadosConfiguracoes.ChaveComunicacao)
+        Dim parametros As String = String.Format("protocol=TCP,ipaddress={0},port={1},timeout=5000,passwd={2}", ip, m_dadosConfiguracoes.PortaTcp, m_dadosConfiguracoes.ChaveComunicacao)
         Try
-            Me.m_handle = Me.Connect(paramaters)
+            Me.m_handle = Connect(parametros)
         Catch ex As Exception
             GravarErro(ex)
         End Try
@@ -1051,16 +1050,15 @@ Public Class Comunicacao
     End Function
 
     Private Function InteiroParaData(ByVal inteiro As Integer) As Date
-        ' Reverses DataParaInteiro, and the divisors must stay in step with it. &H1EA6E00 is
-        ' 372*86400 (one year), &H28DE80 is 31*86400 (one month), &H15180 is 86400 (one day),
-        ' &HE10 is 3600 and &H3C is 60. A month or day taken from the device that does not exist
-        ' in the calendar, such as the 31st of February, makes the DateTime constructor throw.
+        ' Reverses DataParaInteiro, and the divisors must stay in step with it: a year of 12 months
+        ' of 31 days of 86400 seconds. A month or day taken from the device that does not exist in
+        ' the calendar, such as the 31st of February, makes the DateTime constructor throw.
         Dim retorno As New DateTime( _
-            inteiro \ &H1EA6E00 + 2000, _
-            inteiro \ &H28DE80 Mod 12 + 1, _
-            inteiro \ &H15180 Mod 31 + 1, _
-            inteiro \ &HE10 Mod 24, _
-            inteiro \ &H3C Mod 60, _
+            inteiro \ (12 * 31 * 86400) + 2000, _
+            inteiro \ (31 * 86400) Mod 12 + 1, _
+            inteiro \ 86400 Mod 31 + 1, _
+            inteiro \ (60 * 60) Mod 24, _
+            inteiro \ 60 Mod 60, _
             inteiro Mod 60 _
         )
 
@@ -1117,7 +1115,7 @@ Public Class Comunicacao
         For i As Integer = 1 To linhas.Length - 2
             Dim campos As String() = linhas(i).Split(",")
             Dim pessoa As New Pessoa
-            pessoa.Codigo = campos(1).ToString
+            pessoa.Codigo = campos(1)
             listaEquipamento.Add(pessoa)
         Next
 
@@ -1134,7 +1132,7 @@ Public Class Comunicacao
         If rows.Count = 0 Then Return True
 
         Dim info = String.Join(vbCrLf, rows)
-        codigoRetorno = Me.DeleteDeviceData(Me.m_handle, "user", info.ToString(), "")
+        codigoRetorno = DeleteDeviceData(Me.m_handle, "user", info, "")
 
         If codigoRetorno < 0 Then
             Return False
@@ -1146,7 +1144,7 @@ Public Class Comunicacao
     Private Function EnviarHorarios() As Boolean
 
         ' The empty filter clears the whole timezone table before timezone 1 is written again.
-        Dim codigo = Me.DeleteDeviceData(Me.m_handle, "timezone", "", "")
+        Dim codigo = DeleteDeviceData(Me.m_handle, "timezone", "", "")
 
         If codigo < 0 Then
             Return False
@@ -1187,7 +1185,7 @@ Public Class Comunicacao
         sb.AppendFormat("Hol3Time2={0}{1}", "0", vbTab)
         sb.AppendFormat("Hol3Time3={0}{1}", "0", vbTab)
 
-        codigo = Me.SetDeviceData(Me.m_handle, "timezone", sb.ToString, "")
+        codigo = SetDeviceData(Me.m_handle, "timezone", sb.ToString, "")
 
         If codigo < 0 Then
             Return False
@@ -1213,7 +1211,7 @@ Public Class Comunicacao
         If users.Count = 0 Then Return True
 
         Dim info = String.Join(vbCrLf, users)
-        Dim codigo = Me.SetDeviceData(Me.m_handle, "user", info.ToString(), "")
+        Dim codigo = SetDeviceData(Me.m_handle, "user", info, "")
 
         If codigo < 0 Then
             Return False
@@ -1227,7 +1225,7 @@ Public Class Comunicacao
         If horarios.Count = 0 Then Return True
 
         Dim info2 = String.Join(vbCrLf, horarios)
-        codigo = Me.SetDeviceData(Me.m_handle, "userauthorize", info2.ToString(), "")
+        codigo = SetDeviceData(Me.m_handle, "userauthorize", info2, "")
 
         If codigo < 0 Then
             Return False
