@@ -314,7 +314,7 @@ Finalizar:
             End If
         End If
 
-        Dim tabela As DataTable = m_bancoDeDados.RetornaTabela("select fd.funcionario_id, f.n_identificador, fd.template_codigo, fd.template as temp, f.nome, fd.dedo from funcionarios_digitais fd inner join funcionarios f on f.id = fd.funcionario_id where fd.tipo_biometria = " & CStr(9) &
+        Dim tabela As DataTable = m_bancoDeDados.RetornaTabela("select fd.funcionario_id, f.n_identificador, fd.template_codigo, fd.template as temp, f.nome, fd.dedo from funcionarios_digitais fd inner join funcionarios f on f.id = fd.funcionario_id where fd.tipo_biometria = " & CType(TiposBiometrias.ZK, Short) &
                                                                " and f.invisivel = " & m_bancoDeDados.BooleanSQL(False) &
                                                                " order by f.nome, dedo")
         ' The stored bytes are turned into an ASCII string column. The raw "temp" column is then

@@ -5,7 +5,7 @@ Imports System.Text
 ''' delete them, using overlay panels that are shown and hidden on the same form.
 ''' </summary>
 Public Class frmPESSOA_DIGITAIS
-    Private m_bancoDedados As BancoDeDados
+    Private m_bancoDeDados As BancoDeDados
     Private m_pessoaId As Integer
     Private m_telaCarregada As Boolean
     ''' <summary>
@@ -59,7 +59,7 @@ Public Class frmPESSOA_DIGITAIS
         sBuffer.Append(TiposBiometrias.ZK)
         sBuffer.Append(" ORDER BY tipo_biometria, dedo")
 
-        tabelaBiometrias = m_bancoDedados.RetornaTabela(sBuffer.ToString)
+        tabelaBiometrias = m_bancoDeDados.RetornaTabela(sBuffer.ToString)
 
         ' The extra columns are added after the query, so the query columns keep indexes 0 to 6.
         tabelaBiometrias.Columns.Add("dedo_nome", GetType(String))
@@ -206,7 +206,7 @@ Public Class frmPESSOA_DIGITAIS
                 MsgBox(traducao.TraduzPalavra("O limite máximo de capturas foi atingido. Clique em OK para concluir o cadastro.", False, False), MsgBoxStyle.Exclamation)
                 cmdCAPTURAR.Enabled = False
                 cmdCAPTURAR.Tag = "des"
-            ElseIf m_melhorTemplate.Qualidade < 70 Then
+            ElseIf m_melhorTemplate.Qualidade < ScannerDigitais.CONFIG_TRIX_ZK_Qualidade_Minima Then
                 lblAVISO.Tag = "n"
                 lblAVISO.Text = traducao.TraduzPalavra("Continue informando a mesma digital várias vezes para completar o cadastro", False, False)
                 CapturarDigital()
@@ -352,11 +352,11 @@ Public Class frmPESSOA_DIGITAIS
             TemplateDados.Qualidade = dadosBiometria.TemplateQualidade
             m_melhorTemplate = TemplateDados
 
-            txtINCLUIDO.Text = pessoasDigitais.RetornarNomeUsuario(dadosBiometria.CriacaousuarioId) & " - " & dadosBiometria.CriacaoData.ToString("dd/MM/yyyy HH:mm:ss")
+            txtINCLUIDO.Text = pessoasDigitais.RetornarNomeUsuario(dadosBiometria.CriacaousuarioId) & " - " & dadosBiometria.CriacaoData.ToString(FORMATO_DATAHORA_COMPLETA)
 
             ' An ID of 0 means the record was never changed.
             If dadosBiometria.AlteracaousuarioId <> 0 Then
-                txtALTERADO.Text = pessoasDigitais.RetornarNomeUsuario(dadosBiometria.AlteracaousuarioId) & " - " & dadosBiometria.AlteracaoData.ToString("dd/MM/yyyy HH:mm:ss")
+                txtALTERADO.Text = pessoasDigitais.RetornarNomeUsuario(dadosBiometria.AlteracaousuarioId) & " - " & dadosBiometria.AlteracaoData.ToString(FORMATO_DATAHORA_COMPLETA)
             Else
                 txtALTERADO.Text = ""
             End If
@@ -404,7 +404,7 @@ Public Class frmPESSOA_DIGITAIS
     Private Sub frmPESSOA_DIGITAIS_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Cursor.Current = Cursors.WaitCursor
 
-        m_bancoDedados = BancoDeDados.RetornarSessao()
+        m_bancoDeDados = BancoDeDados.RetornarSessao()
 
         m_pessoaId = funcionarioId
         m_telaCarregada = True
@@ -471,10 +471,8 @@ Public Class frmPESSOA_DIGITAIS
 
     Private Sub cmdCAP_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCAP_OK.Click
         Dim VEZES As String
-        Dim QUAL As Short
 
         VEZES = "2"
-        QUAL = 70
 
         ' VEZES is the minimum capture count: with "2", a single capture is refused.
         If m_listaDeDigitais.Count <= CInt(VEZES) - 1 Then
@@ -508,7 +506,7 @@ Public Class frmPESSOA_DIGITAIS
         ' and added to the capture list once, before validation.
         If CInt(pnlDIGITAL.Tag) > 0 AndAlso m_listaDeDigitais.Count = 0 Then
             scannerTemplate = New TemplateScanner
-            tabelaBiometrias = m_bancoDedados.RetornaTabela("select template from funcionarios_digitais where id = " + pnlDIGITAL.Tag.ToString)
+            tabelaBiometrias = m_bancoDeDados.RetornaTabela("select template from funcionarios_digitais where id = " + pnlDIGITAL.Tag.ToString)
 
             Try
                 If tabelaBiometrias.Rows.Count > 0 Then
@@ -562,8 +560,6 @@ Public Class frmPESSOA_DIGITAIS
 
         dadosBiometria.ImagensDigitais = listaImagens.ToArray
 
-        resultadoGravacao = New PessoasDigitais.ResultadoGravacaoDigital
-
         If CInt(pnlDIGITAL.Tag) = 0 Then
             resultadoGravacao = pessoasDigitais.IncluirDigital(dadosBiometria)
         Else
@@ -594,8 +590,6 @@ Public Class frmPESSOA_DIGITAIS
             Exit Sub
         End If
 
-        Dim dedo As String
-        dedo = dgvLISTA_DIGITAIS.Rows(dgvLISTA_DIGITAIS.Rows.Count - 1).Cells("dedo_nome").Value.ToString
         optEXC_ULTIMO.Checked = True
         pnlEXCLUIR.Visible = True
     End Sub
