@@ -261,7 +261,7 @@ Public Class frmCONFIGURACOES
 
 #End Region
 
-    Private Sub frmCONFIG_PRIMMEACESSO_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCONFIGURACOES_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         AjustarTela()
         ' The combos must be bound before CarregaDados assigns SelectedValue to them.
@@ -301,11 +301,11 @@ Public Class frmCONFIGURACOES
         ' The wait loop below keeps pumping messages with DoEvents instead of blocking on the
         ' thread. Receber reaches the form through Me.Invoke, which only completes while the UI
         ' thread processes messages, so a plain Join here would hang.
-        Dim thrBuscaDispositivos As New System.Threading.Thread(AddressOf Receber)
+        Dim threadComunicacao As New System.Threading.Thread(AddressOf Receber)
         Application.DoEvents()
-        thrBuscaDispositivos.Start()
+        threadComunicacao.Start()
 
-        While thrBuscaDispositivos.IsAlive
+        While threadComunicacao.IsAlive
             Application.DoEvents()
             System.Threading.Thread.Sleep(50)
         End While
@@ -319,11 +319,11 @@ Public Class frmCONFIGURACOES
         If Not ConsisteDados() Then Exit Sub
 
         HabilitarBotoes(False)
-        Dim thrBuscaDispositivos As New System.Threading.Thread(AddressOf Enviar)
+        Dim threadComunicacao As New System.Threading.Thread(AddressOf Enviar)
         Application.DoEvents()
-        thrBuscaDispositivos.Start()
+        threadComunicacao.Start()
 
-        While thrBuscaDispositivos.IsAlive
+        While threadComunicacao.IsAlive
             Application.DoEvents()
             System.Threading.Thread.Sleep(50)
         End While
@@ -333,11 +333,11 @@ Public Class frmCONFIGURACOES
     Private Sub lnkLISTAR_STATUS_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLISTAR_STATUS.LinkClicked
 
         HabilitarBotoes(False)
-        Dim thrBuscaDispositivos As New System.Threading.Thread(AddressOf ReceberStatus)
+        Dim threadComunicacao As New System.Threading.Thread(AddressOf ReceberStatus)
         Application.DoEvents()
-        thrBuscaDispositivos.Start()
+        threadComunicacao.Start()
 
-        While thrBuscaDispositivos.IsAlive
+        While threadComunicacao.IsAlive
             Application.DoEvents()
             System.Threading.Thread.Sleep(50)
         End While

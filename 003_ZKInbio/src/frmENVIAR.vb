@@ -48,16 +48,16 @@ Public Class frmENVIAR
 
       HabilitaLinks(False)
 
-      Dim threadInfo As Thread
+      Dim threadEnvio As Thread
 
-      threadInfo = New Thread(AddressOf EnviarDataHora)
+      threadEnvio = New Thread(AddressOf EnviarDataHora)
 
-      threadInfo.Start()
+      threadEnvio.Start()
 
       ' Sleeping and pumping messages keeps the form responsive, so a Cancel click can set
       ' m_cancelou and end this wait. Cancelling only stops the wait; the worker thread is not
       ' stopped here, and the next send's worker waits for it.
-      While threadInfo.IsAlive AndAlso Not m_cancelou
+      While threadEnvio.IsAlive AndAlso Not m_cancelou
          Thread.Sleep(50)
          Application.DoEvents()
       End While
@@ -82,13 +82,13 @@ Public Class frmENVIAR
 
       HabilitaLinks(False)
 
-      Dim threadInfo As Thread
+      Dim threadEnvio As Thread
 
-      threadInfo = New Thread(AddressOf EnviarFuncionarios)
+      threadEnvio = New Thread(AddressOf EnviarFuncionarios)
 
-      threadInfo.Start()
+      threadEnvio.Start()
 
-      While threadInfo.IsAlive AndAlso Not m_cancelou
+      While threadEnvio.IsAlive AndAlso Not m_cancelou
          Thread.Sleep(50)
          Application.DoEvents()
       End While

@@ -68,14 +68,14 @@ Public Class frmRECEBER
 
     Private Sub frmRECEBER_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 
-        Dim calculaDiferenca As Thread
+        Dim threadColeta As Thread
 
-        calculaDiferenca = New Thread(AddressOf Coleta)
+        threadColeta = New Thread(AddressOf Coleta)
 
-        calculaDiferenca.Start()
+        threadColeta.Start()
 
         ' Polls every 50 ms, and DoEvents keeps the Cancel click reachable while the thread runs.
-        While calculaDiferenca.IsAlive AndAlso Not m_cancelou
+        While threadColeta.IsAlive AndAlso Not m_cancelou
             Thread.Sleep(50)
             Application.DoEvents()
         End While
