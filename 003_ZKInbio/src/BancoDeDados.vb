@@ -190,7 +190,7 @@ Public Class BancoDeDados
         Finally
             ' The reader is closed even when parsing throws.
             If Not sr Is Nothing Then
-                CType(sr, IDisposable).Dispose()
+                sr.Dispose()
             End If
         End Try
 

@@ -527,10 +527,10 @@ Imports Secullum.DBA
     End Function
 
     ''' <summary>
-    ''' Both callers pass the fingerprint record id here, not an employee id, so image files are
-    ''' keyed by record: record 12 gives "12-0.png", "12-1.png" and so on.
+    ''' Image files are keyed by fingerprint record: record 12 gives "12-0.png", "12-1.png" and so
+    ''' on.
     ''' </summary>
-    Private Sub SalvarImagem(funcionarioId As Integer, imagens() As Image)
+    Private Sub SalvarImagem(digitalId As Integer, imagens() As Image)
         ' Nothing leaves any existing image files untouched. An empty array deletes all of
         ' this record's files and writes none.
         If IsNothing(imagens) Then
@@ -557,7 +557,7 @@ Imports Secullum.DBA
             For Each Arquivo In My.Computer.FileSystem.GetFiles(
                             Caminho,
                             FileIO.SearchOption.SearchTopLevelOnly,
-                            funcionarioId & "-*.png")
+                            digitalId & "-*.png")
 
                 System.IO.File.Delete(Arquivo)
             Next
@@ -569,7 +569,7 @@ Imports Secullum.DBA
 
             ' The array index is the file suffix. Nothing entries are skipped, so suffixes can
             ' have gaps, for example 0 and 2.
-            Dim ArquivoFinal As String = Caminho & funcionarioId & "-" & i & ".png"
+            Dim ArquivoFinal As String = Caminho & digitalId & "-" & i & ".png"
 
             Try
                 If Not IsNothing(imagens(i)) Then

@@ -133,7 +133,7 @@ Public Class ScannerDigitais
         ' holds no unmanaged resource, is left open for it.
         Dim imagemBitmap As Bitmap
         Dim memoryStream As New MemoryStream(CType(imagemBytes, Byte()))
-        imagemBitmap = New Bitmap(CType(memoryStream, Stream))
+        imagemBitmap = New Bitmap(memoryStream)
 
         Return imagemBitmap
 

@@ -120,7 +120,6 @@ Module modPRINCIPAL
 
         ' Idioma 0 leaves all text as designed. Only the form title gets xCASE.
         If idioma = 0 Then Exit Sub
-        Dim formNome As String = Form.Name
         Form.Text = traducao.TraduzPalavra(Form.Text, PrimeiraLetraMaiuscula, xCASE)
 
         For Each control As Control In Form.Controls
