@@ -19,6 +19,8 @@ Public Class Mensagens
     Private Sub Responder()
         While _ativo
             Thread.Sleep(100)
+            ' A responder disposed during the sleep answers no more boxes.
+            If Not _ativo Then Exit While
             Try
                 For Each caixa In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso Not _respondidas.Contains(f)).ToArray()
                     _respondidas.Add(caixa)
