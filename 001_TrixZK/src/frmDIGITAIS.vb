@@ -427,10 +427,7 @@ Public Class frmDIGITAIS
         For Each funcionario As Funcionario In funcionarios
 
             If _cancelarOperacao Then
-                MsgBox(Traducao._traducao.TraduzPalavra("Processo cancelado", False, False), MsgBoxStyle.Information)
-                Me.Invoke(Sub()
-                              btnCANCELAR_COMUNICACAO.Enabled = True
-                          End Sub)
+                AvisarProcessoCancelado()
                 Exit Sub
             End If
 
@@ -611,10 +608,7 @@ Public Class frmDIGITAIS
         'Apaga cada digital
         For Each rowDgv As DataGridViewRow In dgvLOCAIS.SelectedRows
             If _cancelarOperacao Then
-                MsgBox(Traducao._traducao.TraduzPalavra("Processo cancelado", False, False), MsgBoxStyle.Information)
-                Me.Invoke(Sub()
-                              btnCANCELAR_COMUNICACAO.Enabled = True
-                          End Sub)
+                AvisarProcessoCancelado()
                 Exit For
             End If
 
@@ -645,10 +639,7 @@ Public Class frmDIGITAIS
 
         For Each rowDgv As DataGridViewRow In dgvEQUIP.SelectedRows
             If _cancelarOperacao Then
-                MsgBox(Traducao._traducao.TraduzPalavra("Processo cancelado", False, False), MsgBoxStyle.Information)
-                Me.Invoke(Sub()
-                              btnCANCELAR_COMUNICACAO.Enabled = True
-                          End Sub)
+                AvisarProcessoCancelado()
                 Exit For
             End If
 
@@ -753,10 +744,7 @@ Public Class frmDIGITAIS
 
         Dim resposta As RespostaOffline = _equipamentoTrixZk.ReceberDigitais(digitais)
         If resposta.ComunicacaoCancelada Then
-            MsgBox(Traducao._traducao.TraduzPalavra("Processo cancelado", False, False), MsgBoxStyle.Information)
-            Me.Invoke(Sub()
-                          btnCANCELAR_COMUNICACAO.Enabled = True
-                      End Sub)
+            AvisarProcessoCancelado()
         ElseIf resposta.ErroComunicacao Then
             MsgBox(resposta.MensagemErro, MsgBoxStyle.Critical)
         Else
@@ -790,10 +778,7 @@ Public Class frmDIGITAIS
         End If
 
         If resposta.ComunicacaoCancelada Then
-            MsgBox(Traducao._traducao.TraduzPalavra("Processo cancelado", False, False), MsgBoxStyle.Information)
-            Me.Invoke(Sub()
-                          btnCANCELAR_COMUNICACAO.Enabled = True
-                      End Sub)
+            AvisarProcessoCancelado()
         ElseIf resposta.ErroComunicacao Then
             MsgBox(resposta.MensagemErro, MsgBoxStyle.Critical)
         Else
@@ -843,6 +828,17 @@ Public Class frmDIGITAIS
         btnLISTAR.Enabled = habilitar
         btnAPAGAR_EQUIP.Enabled = habilitar
         btnSALVAR_ARQUIVO_USB.Enabled = habilitar
+    End Sub
+
+    ''' <summary>
+    ''' Tells the user that the operation was cancelled and enables the cancel button again. Workers
+    ''' call it, so the button is reached through Invoke.
+    ''' </summary>
+    Private Sub AvisarProcessoCancelado()
+        MsgBox(Traducao._traducao.TraduzPalavra("Processo cancelado", False, False), MsgBoxStyle.Information)
+        Me.Invoke(Sub()
+                      btnCANCELAR_COMUNICACAO.Enabled = True
+                  End Sub)
     End Sub
 
     Private Sub ExibirPainelComunicacao(ByVal exibir As Boolean)
